@@ -1,0 +1,57 @@
+// Stands in for the Amazon Mobile Ads SDK (Com.Amazon.Device.Ads): an ad view that never has an ad, so every LoadAd
+// reports to its listener that it failed to load.
+using Android.App;
+using Android.Views;
+
+namespace Com.Amazon.Device.Ads
+{
+    public static class AdRegistration
+    {
+        public static void SetAppKey(string appKey) { }
+    }
+
+    public sealed class AdSize
+    {
+        public static readonly AdSize SIZE300x250 = new AdSize(300, 250);
+        public static readonly AdSize SIZE600x90 = new AdSize(600, 90);
+
+        private AdSize(int width, int height) { Width = width; Height = height; }
+        public int Width { get; }
+        public int Height { get; }
+    }
+
+    public interface IAd { }
+
+    public class AdError
+    {
+        public AdError(string message) { Message = message; }
+        public string Message { get; }
+    }
+
+    public interface IAdListener
+    {
+        void OnAdFailedToLoad(IAd ad, AdError error);
+    }
+
+    public class DefaultAdListener : IAdListener
+    {
+        public virtual void OnAdFailedToLoad(IAd ad, AdError error) { }
+    }
+
+    public class AdLayout : View, IAd
+    {
+        private IAdListener listener;
+
+        public AdLayout(Activity activity, AdSize adSize) : base(activity) { }
+
+        public void SetListener(IAdListener listener) { this.listener = listener; }
+
+        public bool LoadAd()
+        {
+            listener?.OnAdFailedToLoad(this, new AdError("No ad to show"));
+            return true;
+        }
+
+        public void Destroy() { }
+    }
+}
