@@ -44,7 +44,9 @@ namespace Android.Graphics
         {
             return Task.Run(() =>
             {
-                ImageResult image = ImageResult.FromStream(stream, ColorComponents.RedGreenBlueAlpha);
+                var bytes = new MemoryStream();
+                stream.CopyTo(bytes);
+                ImageResult image = ImageResult.FromMemory(bytes.ToArray(), ColorComponents.RedGreenBlueAlpha);
                 return Bitmap.FromRgba(image.Width, image.Height, image.Data);
             });
         }

@@ -23,8 +23,9 @@ namespace Wombat
         private const int INVALID_SESSION = -1;
         private static readonly string GENERAL_SESSION_ERROR = "Error Reporting Session";
         private const int STARTUP_DELAY_MS = 15;
-        private static readonly string SESSION_URL = "https://data.adserver.example/session";
-        private static readonly string ADREQ_URL = "https://data.adserver.example/adrequest";
+        // WOMBAT_SERVER_URL (e.g. http://127.0.0.1:8642) points the library at another server.
+        private static readonly string SESSION_URL = (Environment.GetEnvironmentVariable("WOMBAT_SERVER_URL") ?? "https://data.adserver.example") + "/session";
+        private static readonly string ADREQ_URL = (Environment.GetEnvironmentVariable("WOMBAT_SERVER_URL") ?? "https://data.adserver.example") + "/adrequest";
         private static Random rand = new Random();
 
         private static WombatState stateData;
