@@ -7,7 +7,6 @@ using Microsoft.Xna.Framework;
 using Salad;
 
 using Backgammon.GameModel;
-using Backgammon.GameModel.JalleraRules;
 using Backgammon.GameModel.Players;
 
 using Wombat;
@@ -20,6 +19,21 @@ namespace Backgammon
         public static Color TitleColor = new Color(252, 228, 22);
 
         private List<Asset> Assets;
+
+        /// <summary>
+        /// Registers the screens, shows the loading screen and queues the load steps, which end on
+        /// the main menu or the board.
+        /// </summary>
+        public BackgammonGame()
+        {
+            this["loadingScreen"] = new LoadingScreen(this);
+            this["mainMenu"] = new MainMenu(this);
+            this["gameSetup"] = new GameSetup(this);
+            this["gameModel"] = new GameModelUI(this);
+            StartTransition("loadingScreen");
+            AddLoadStep(LoadSavedGame);
+            AddLoadStep(SetupElbeRex);
+        }
 
         /// <summary>
         /// Clearing the flag lets the rating prompt try once more after each resume.
@@ -123,7 +137,7 @@ namespace Backgammon
 
         private static void SetupElbeRex(SaladGame game, Microsoft.Xna.Framework.Content.ContentManager content)
         {
-            WombatLib.Initialize("YOUR_WOMBAT_APP_KEY", null);
+            Wombat.WombatLib.Initialize("YOUR_WOMBAT_APP_KEY", null);
         }
     }
     public static class Experiments

@@ -4,16 +4,12 @@ using Microsoft.Xna.Framework;
 using Microsoft.Xna.Framework.Graphics;
 using Microsoft.Xna.Framework.Audio;
 using Microsoft.Xna.Framework.Content;
-using Microsoft.Xna.Framework.GamerServices;
 using Microsoft.Xna.Framework.Input;
 using Microsoft.Xna.Framework.Media;
 using Salad;
 using Backgammon.GameModel;
 using Backgammon.GameModel.Players;
-using Backgammon.GameModel.Pieces;
-using Backgammon.GameModel.Board;
 using Backgammon.Utils;
-using Bririrel.Wombat.Core;
 
 namespace Backgammon
 {

@@ -1,7 +1,6 @@
 using System;
 
 
-using System.Diagnostics;
 
 
 using Android.App;
@@ -15,7 +14,6 @@ using Microsoft.Xna.Framework.Graphics;
 
 using Android.Graphics;
 
-using Android.Media;
 
 
 using Android.Graphics.Drawables;

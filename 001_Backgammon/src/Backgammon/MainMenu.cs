@@ -9,10 +9,8 @@ using Backgammon.GameModel;
 using Backgammon.Screens;
 using Microsoft.Xna.Framework;
 using Microsoft.Xna.Framework.Audio;
-using Microsoft.Xna.Framework.GamerServices;
 using Microsoft.Xna.Framework.Graphics;
 using Microsoft.Xna.Framework.Media;
-using Microsoft.Xna.Framework.Net;
 using Salad;
 using WombatLib;
 
@@ -126,7 +124,7 @@ namespace Backgammon {
 			RemoveAdvertising();
 			var mult = DrawMode.Scale.X*1.5f;
 			cornerAdView = new WombatAdView(MainActivity.Instance);
-			cornerAdView.WombatAdType = Wombat.WombatAdType.MediumRect300x250;
+			cornerAdView.WombatAdType = Wombat.WombatAdType.Web300x250;
 			cornerAdView.WombatAppKey = "YOUR_WOMBAT_APP_KEY";
 			var lp = new RelativeLayout.LayoutParams((int)(210*mult+.5f),(int)(280*mult+.5f));
 			lp.AddRule(LayoutRules.AlignParentTop);

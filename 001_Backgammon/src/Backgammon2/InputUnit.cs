@@ -1,6 +1,5 @@
 using Backgammon.GameModel;
 using Backgammon.GameModel.Players;
-using Backgammon.GameModel.JalleraRules;
 
 namespace Backgammon2
 {

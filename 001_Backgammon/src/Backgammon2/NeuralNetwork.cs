@@ -2,7 +2,6 @@ using System;
 
 using Backgammon.GameModel;
 using Backgammon.GameModel.Players;
-using Backgammon.GameModel.JalleraRules;
 using System.IO;
 using Microsoft.Xna.Framework;
 

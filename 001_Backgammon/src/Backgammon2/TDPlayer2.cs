@@ -4,7 +4,6 @@ using System.Collections.Generic;
 
 using Backgammon.GameModel;
 using Backgammon.GameModel.Players;
-using Backgammon.GameModel.JalleraRules;
 
 using Salad;
 

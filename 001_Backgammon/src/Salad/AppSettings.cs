@@ -1,7 +1,6 @@
 using Backgammon.GameModel;
 using Backgammon.GameModel.Players;
 using Microsoft.Xna.Framework;
-using SyneNo.WombatUI.Userdata;
 using System;
 using System.Collections.Generic;
 using System.Runtime.Serialization;

@@ -1,7 +1,6 @@
 using System;
 using Microsoft.Xna.Framework;
 using Salad;
-using Salad.Tweening;
 
 namespace Backgammon.GameModel
 {

@@ -3,7 +3,6 @@ using Microsoft.Xna.Framework.Content;
 using Microsoft.Xna.Framework.Graphics;
 using Microsoft.Xna.Framework.Input.Touch;
 using Android.Content;
-using Android.Media;
 using Newtonsoft.Json;
 using Salad;
 using System;
