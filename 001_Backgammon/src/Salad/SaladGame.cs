@@ -40,7 +40,6 @@ namespace Salad
         private readonly Dictionary<string, SaladGameComponent> components = new Dictionary<string, SaladGameComponent>();
         private readonly List<AssetLoad> loadSteps = new List<AssetLoad>();
         private readonly Dictionary<string, ScoreManager> scoreManagers = new Dictionary<string, ScoreManager>();
-        private bool initialized;
         private SaladGameComponent current, next;
         private TransitionMode transition = TransitionMode.None;
         private float transitionAlpha;
@@ -58,7 +57,8 @@ namespace Salad
         }
 
         /// <summary>
-        /// The top-level component registered under the name, or null; setting registers one.
+        /// The top-level component registered under the name, or null; setting registers and
+        /// initializes one.
         /// </summary>
         public SaladGameComponent this[string name]
         {
@@ -66,8 +66,7 @@ namespace Salad
             set
             {
                 components[name] = value;
-                if (initialized)
-                    value.Initialize();
+                value.Initialize();
             }
         }
 
@@ -112,14 +111,6 @@ namespace Salad
             if (!scoreManagers.TryGetValue(id, out m))
                 scoreManagers[id] = m = new ScoreManager(id);
             return m;
-        }
-
-        protected override void Initialize()
-        {
-            base.Initialize();
-            foreach (var c in components.Values)
-                c.Initialize();
-            initialized = true;
         }
 
         protected override void LoadContent()
