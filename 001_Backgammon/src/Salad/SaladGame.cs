@@ -52,7 +52,6 @@ namespace Salad
         {
             graphics = new GraphicsDeviceManager(this) { PreferredBackBufferWidth = 1280, PreferredBackBufferHeight = 768 };
             IsMouseVisible = true;
-            Window.AllowUserResizing = true;
             screenSize = new Point(graphics.PreferredBackBufferWidth, graphics.PreferredBackBufferHeight);
         }
 

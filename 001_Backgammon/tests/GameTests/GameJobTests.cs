@@ -192,6 +192,12 @@ namespace GameTests
             game.Tap(setup, 16);
             Assert.True(s.CrawfordRule);
 
+            var hint = typeof(GameSetup).GetField("doublingCubeHintShow", BindingFlags.NonPublic | BindingFlags.Instance);
+            game.Tap(setup, 18);            // the cube's ? shows its hint, and hides it again
+            Assert.True((bool)hint.GetValue(setup));
+            game.Tap(setup, 18);
+            Assert.False((bool)hint.GetValue(setup));
+
             game.Tap(setup, 3);             // player 1's name and avatar
             Assert.IsType<PlayerInfoDialog>(setup.ActiveChild);
         }
