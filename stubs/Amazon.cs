@@ -12,21 +12,13 @@ namespace Com.Amazon.Device.Ads
 
     public sealed class AdSize
     {
-        public static readonly AdSize SIZE300x250 = new AdSize(300, 250);
-        public static readonly AdSize SIZE600x90 = new AdSize(600, 90);
-
-        private AdSize(int width, int height) { Width = width; Height = height; }
-        public int Width { get; }
-        public int Height { get; }
+        public static readonly AdSize SIZE300x250 = new AdSize();
+        public static readonly AdSize SIZE600x90 = new AdSize();
     }
 
     public interface IAd { }
 
-    public class AdError
-    {
-        public AdError(string message) { Message = message; }
-        public string Message { get; }
-    }
+    public class AdError { }
 
     public interface IAdListener
     {
@@ -48,7 +40,7 @@ namespace Com.Amazon.Device.Ads
 
         public bool LoadAd()
         {
-            listener?.OnAdFailedToLoad(this, new AdError("No ad to show"));
+            listener?.OnAdFailedToLoad(this, new AdError());
             return true;
         }
 

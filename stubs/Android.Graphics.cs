@@ -102,7 +102,6 @@ namespace Android.Graphics.Drawables
     {
         private readonly Drawable[] layers;
         public TransitionDrawable(Drawable[] layers) { this.layers = layers; }
-        public int NumberOfLayers => layers.Length;
         public Drawable GetDrawable(int index) => layers[index];
         /// <summary>The cross-fade from the first layer to the second; nothing is drawn here.</summary>
         public void StartTransition(int durationMillis) { }

@@ -112,12 +112,8 @@ namespace Android.Views
 
         public class MarginLayoutParams : LayoutParams
         {
-            public int LeftMargin, TopMargin, RightMargin, BottomMargin;
             public MarginLayoutParams(int width, int height) : base(width, height) { }
-            public void SetMargins(int left, int top, int right, int bottom)
-            {
-                LeftMargin = left; TopMargin = top; RightMargin = right; BottomMargin = bottom;
-            }
+            public void SetMargins(int left, int top, int right, int bottom) { }
         }
     }
 }
@@ -134,9 +130,8 @@ namespace Android.Widget
 
         public new class LayoutParams : MarginLayoutParams
         {
-            public readonly List<LayoutRules> Rules = new List<LayoutRules>();
             public LayoutParams(int width, int height) : base(width, height) { }
-            public void AddRule(LayoutRules verb) { Rules.Add(verb); }
+            public void AddRule(LayoutRules verb) { }
         }
     }
 
