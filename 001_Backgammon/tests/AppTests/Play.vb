@@ -1,0 +1,75 @@
+''' <summary>Moves of a game, made through the board's own handlers.</summary>
+Module Play
+    Function Board() As Backgammon.BackGammon
+        Return Ui.Board
+    End Function
+
+    ''' <summary>Raises a mouse event of a control as the mouse does.</summary>
+    Sub Mouse(c As Control, name As String, e As EventArgs)
+        c.GetType().GetMethod(name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, New Object() {e})
+    End Sub
+
+    ''' <summary>New game, person to person (the answer Yes ends a game in session).</summary>
+    Sub NewGame(Optional opponent As String = "Human Opponent")
+        If opponent = "Human Opponent" Then Board.rb_man_to_man.Checked = True Else Board.rb_vs_computer.Checked = True
+        If GameInSession Then Ui.Answers.Enqueue(DialogResult.Yes)
+        Ui.Click(Board.pb_new_game)
+    End Sub
+
+    ''' <summary>New game whose order throw gives Red 6 and Black 1, so Red starts.</summary>
+    Sub StartRunning(Optional opponent As String = "Human Opponent")
+        NewGame(opponent)
+        Board.Die1.Tag = 6
+        BepalenVolgorde()
+        Board.Die1.Tag = 1
+        BepalenVolgorde()
+    End Sub
+
+    ''' <summary>What the dice timer does once both dice have rolled.</summary>
+    Sub Roll(d1 As Integer, d2 As Integer)
+        Board.Die1.Tag = d1
+        Board.Die2.Tag = d2
+        Waiting4Dice = False
+        ProcessThisTurn()
+    End Sub
+
+    Function Checker(i As Integer) As PictureBox
+        Return CType(Board.Controls.Find(Pawns(i).Name, True)(0), PictureBox)
+    End Function
+
+    Sub Pick(i As Integer)
+        Mouse(Checker(i), "OnMouseEnter", EventArgs.Empty)
+        Mouse(Checker(i), "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
+    End Sub
+
+    ''' <summary>Plays the die with the first checker of the colour it moves, as a player picks one
+    ''' and clicks the die; returns that checker's index.</summary>
+    Function MoveWith(die As PictureBox, Optional first As Integer = 0) As Integer
+        For i = first To first + 14
+            If Pawns(i).CanMove Then
+                Dim before = Pawns(i).MyPointIndex
+                Pick(i)
+                Ui.Click(die)
+                If Pawns(i).MyPointIndex <> before Then Return i
+                If Board.pb_groene_vink.Visible Then Ui.Click(Board.pb_groene_vink)
+            End If
+        Next
+        Return -1
+    End Function
+
+    Function Positions() As String
+        Return String.Join(",", Pawns.Select(Function(p) p.MyPointIndex))
+    End Function
+
+    ''' <summary>A recording of Red's first two moves, ended as closing the window ends it.</summary>
+    Function MakeRecording() As Integer
+        StartRunning()
+        Ui.Answers.Enqueue("two moves")
+        Ui.Click(Board.pb_rec_record)
+        Roll(3, 1)
+        MoveWith(Board.Die1)
+        MoveWith(Board.Die2)
+        SaveEndGame()
+        Return RecordingID
+    End Function
+End Module
