@@ -678,8 +678,12 @@ Partial Public Class BackGammon
             Dim newpointindex As Integer
 
             ' The index comes from characters 6 and 7 of the name, the same way the log text is
-            ' built above.
-            newpointindex = CInt(Mid(Newparent.Name, 6, 2))
+            ' built above; a move that entered from the bar goes back to the bar (-42).
+            If InStr(Newparent.Name, "pb_blotbox") Then
+                newpointindex = -42
+            Else
+                newpointindex = CInt(Mid(Newparent.Name, 6, 2))
+            End If
 
             ' The checker is hidden while its parent changes and shown again only after Location
             ' is set. Location (0, 0) is relative to the new parent. BringToFront puts it above
@@ -695,12 +699,18 @@ Partial Public Class BackGammon
 
             Pawns(mycheckerId).MyLocation = Newparent.Name
 
-            ' point increment
+            ' point increment, or bar count increment
 
-            Points(newpointindex).Value = Points(newpointindex).Value + 1
-            ' Ownership goes to the current player, since a take-back only reverses a move made in
-            ' the running turn.
-            Points(newpointindex).Player = PlayerSequence(CurrentPlayer).MyColor
+            If newpointindex = -42 Then
+                Dim barcount As Label = CType(Controls(Newparent.Name.Replace("pb_", "lbl_")), Label)
+                barcount.Text = Strings.Right("0" & CInt(barcount.Text) + 1, 2)
+                barcount.Visible = True
+            Else
+                Points(newpointindex).Value = Points(newpointindex).Value + 1
+                ' Ownership goes to the current player, since a take-back only reverses a move made in
+                ' the running turn.
+                Points(newpointindex).Player = PlayerSequence(CurrentPlayer).MyColor
+            End If
 
             ' Index2Rollback2 points at the TurnStatus entry to undo next. Each take-back steps it
             ' one entry back, so moves are undone in reverse order. After entry 0 has been undone,

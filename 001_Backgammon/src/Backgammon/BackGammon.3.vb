@@ -180,7 +180,7 @@ Partial Public Class BackGammon
     Private Sub doRecstop()
         ' This branch covers a recording that was started but stored no moves. Its SaveGames row
         ' is removed so empty recordings are not kept.
-        If CurrentlyRecording = True AndAlso Get_Aantal("select count(*) from Moves where gme_id = " & Recording_GME_ID) = 0 Then
+        If CurrentlyRecording = True AndAlso Get_Aantal("select count(*) from Moves where gme_id = " & RecordingID) = 0 Then
             'Delete unsaved game details from savegame table
             Me.Cursor = Cursors.AppStarting
             Log("Nothing recorded, Recording cancelled.")

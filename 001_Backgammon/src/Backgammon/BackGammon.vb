@@ -73,11 +73,13 @@ Partial Public Class BackGammon
             MsgBoxResult = MsgBox("Do you whish to abandon the current game?", MsgBoxStyle.OkCancel Or MsgBoxStyle.AbortRetryIgnore Or MsgBoxStyle.Question, "Game interrupted by User")
             If (MsgBoxResult = MsgBoxResult.Ok) OrElse (MsgBoxResult = MsgBoxResult.Yes) Then
                 My.Settings.Save()
+                ' A running recording stores its end now, while the game is still in session.
+                If CurrentlyRecording Then SQL.SaveEndGame() : CurrentlyRecording = False
                 ' GameInSession is cleared before Close so the Closing handler does not ask the
                 ' same question a second time.
                 GameInSession = False
-                ' Close still runs BackGammon_Closing, which stores an active recording and closes
-                ' the database connection before End stops the process.
+                ' Close still runs BackGammon_Closing, which closes the database connection
+                ' before End stops the process.
                 Me.Close()
                 Application.Exit()
                 End
@@ -328,6 +330,8 @@ Partial Public Class BackGammon
             pb_black.Visible = False
             pb_red.Visible = False
             Opponent = "Human Opponent"
+            My.Settings.Opponent = Opponent
+            My.Settings.Save()
         End If
 
     End Sub
@@ -347,6 +351,8 @@ Partial Public Class BackGammon
             pb_black.Visible = True
             pb_red.Visible = True
             Opponent = "Computer Opponent"
+            My.Settings.Opponent = Opponent
+            My.Settings.Save()
         End If
 
     End Sub

@@ -348,6 +348,7 @@ Module Init
         ' "00".
         BackGammon.lbl_redbox_count.Text = "00"
         BackGammon.lbl_blackbox_count.Text = "00"
+        SetSurplusLabels()
     End Sub
     ''' <summary>
     ''' Uses the same steps as ResetBoard with a different red layout: 22:2, 21:5, 20:3 and 19:5,

@@ -275,7 +275,7 @@ Module MainMod
     ''' </summary>
     Public Sub InitRecording(ByRef Success As Boolean)
         '   getting here there are no givens, it is all about to write the start situation
-        Success = True
+        Success = False
         Dim Prompt As String = "Please give a description for this recording"
         Dim Title As String = "Recording description:"
         Dim response = ""
@@ -1179,6 +1179,8 @@ Module MainMod
 
                 BackGammon.Die1.Image = btn_pic.Image
                 BackGammon.Die2.Image = btn_pic2.Image
+                BackGammon.Die1.Tag = PlayerSequence(0).FirstDiceThrow
+                BackGammon.Die2.Tag = PlayerSequence(1).FirstDiceThrow
 
                 ' The higher first throw moves to index 0 and plays first.
                 SortPlaySequence()        'Order 0-1 morph 1-0
@@ -2235,8 +2237,15 @@ Post_checklocatie:
         Points(Pawns(PawnInx).MyPointIndex).Value -= 1 'Subtract one stone from the current point 
         If Points(Pawns(PawnInx).MyPointIndex).Value = 0 Then Points(Pawns(PawnInx).MyPointIndex).Player = "None"
 
-        'Point number is part of the point member name
-        PrevIndex = Mid(Prevparent.Name, 6, 2)
+        'Point number is part of the point member name; a checker that came from the bar goes back there (-42)
+        If InStr(Prevparent.Name, "pb_blotbox") Then
+            PrevIndex = -42
+            Dim barcount As Label = CType(BackGammon.Controls(Prevparent.Name.Replace("pb_", "lbl_")), Label)
+            barcount.Text = Strings.Right("0" & CInt(barcount.Text) + 1, 2)
+            barcount.Visible = True
+        Else
+            PrevIndex = Mid(Prevparent.Name, 6, 2)
+        End If
 
         Checker.Visible = False
         Checker.Parent = Prevparent
@@ -2245,8 +2254,10 @@ Post_checklocatie:
         Checker.BringToFront()
         Pawns(PawnInx).MyPointIndex = PrevIndex
         Pawns(PawnInx).MyLocation = Prevparent.Name
-        Points(PrevIndex).Value = Points(PrevIndex).Value + 1
-        Points(PrevIndex).Player = PlayerSequence(CurrentPlayer).MyColor
+        If PrevIndex <> -42 Then
+            Points(PrevIndex).Value = Points(PrevIndex).Value + 1
+            Points(PrevIndex).Player = PlayerSequence(CurrentPlayer).MyColor
+        End If
         SetSurplusLabels()
 
         'Find and reset proper TurnStatus arrayelement

@@ -160,6 +160,7 @@ Public Class Restoregame
 
         ' Movability and bear-off are worked out only once every checker is in place.
         SetPawnCanMove()
+        SetSurplusLabels()
         BackGammon.pb_crown.Visible = False
 
         ' Bear-off images are only switched on here, never switched off.

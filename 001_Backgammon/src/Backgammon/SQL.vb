@@ -876,7 +876,11 @@ Module SQL
 
         MySqlClause = ""
         MySqlClause = "select count(*) from Player where MYTYPEOFPLAYER ='Computer Opponent' and GME_ID=" & CInt(Savegame.txt_game_id.Text)
-        Get_Aantal(MySqlClause)
+        If Get_Aantal(MySqlClause) = 0 Then
+            BackGammon.rb_man_to_man.Checked = True
+        Else
+            BackGammon.rb_vs_computer.Checked = True
+        End If
 
         MySqlClause = "select * from SaveGames where ID =" & CInt(Savegame.txt_game_id.Text)
         SaveGameArray(0) = Get_SaveGames(MySqlClause, Succes)
@@ -912,6 +916,7 @@ Module SQL
         Application.DoEvents()
 
         SetPawnCanMove()
+        SetSurplusLabels()
         BackGammon.pb_crown.Visible = False
         If CBool(PlayerCanBearOff("Red")) Then BackGammon.pb_red_bear.Visible = True
         If CBool(PlayerCanBearOff("Black")) Then BackGammon.pb_black_bear.Visible = True
@@ -948,7 +953,11 @@ Module SQL
 
         MySqlClause = ""
         MySqlClause = "select count(*) from Player where MYTYPEOFPLAYER ='Computer Opponent' and GME_ID=" & RecordingID
-        Get_Aantal(MySqlClause)
+        If Get_Aantal(MySqlClause) = 0 Then
+            BackGammon.rb_man_to_man.Checked = True
+        Else
+            BackGammon.rb_vs_computer.Checked = True
+        End If
 
 
         MySqlClause = "select * from SaveGames where ID =" & RecordingID
@@ -983,6 +992,7 @@ Module SQL
         Application.DoEvents()
 
         SetPawnCanMove()
+        SetSurplusLabels()
         BackGammon.pb_crown.Visible = False
         If CBool(PlayerCanBearOff("Red")) Then BackGammon.pb_red_bear.Visible = True
         If CBool(PlayerCanBearOff("Black")) Then BackGammon.pb_black_bear.Visible = True

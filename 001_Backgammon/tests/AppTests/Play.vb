@@ -57,6 +57,38 @@ Module Play
         Return -1
     End Function
 
+    ''' <summary>Plays the die with the movable checker on the point (-42 the bar) of the player
+    ''' whose turn it is.</summary>
+    Sub MoveFrom(point As Integer, die As PictureBox)
+        Dim colour = PlayerSequence(CurrentPlayer).MyColor
+        Pick(Enumerable.Range(0, 30).Last(Function(i) Pawns(i).Player = colour AndAlso Pawns(i).MyPointIndex = point AndAlso Pawns(i).CanMove))
+        Ui.Click(die)
+    End Sub
+
+    ''' <summary>Red 14 and 17, then Black leaves blots on 22 and 21, then Red (5-4) hits on 22.</summary>
+    Sub RedHitsBlack()
+        StartRunning()
+        Roll(3, 1)
+        MoveFrom(11, Board.Die1)
+        MoveFrom(16, Board.Die2)
+        Roll(1, 2)
+        MoveFrom(23, Board.Die1)
+        MoveFrom(23, Board.Die2)
+        Roll(5, 4)
+        MoveFrom(17, Board.Die1)
+    End Sub
+
+    ''' <summary>Loads a recording through File > Load Recorded Game.</summary>
+    Sub LoadRecorded(id As Integer)
+        Ui.Answers.Enqueue(New Action(Of Form)(Sub(f)
+                                                   Dim l = CType(f, LoadRecording)
+                                                   l.txt_game_id.Text = id.ToString
+                                                   Ui.Click(l.btn_load)
+                                                   Ui.Click(l.btn_exit)
+                                               End Sub))
+        Board.ToolStripMenuItem5.PerformClick()
+    End Sub
+
     Function Positions() As String
         Return String.Join(",", Pawns.Select(Function(p) p.MyPointIndex))
     End Function

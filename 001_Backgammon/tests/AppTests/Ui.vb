@@ -75,6 +75,11 @@ Public NotInheritable Class Ui
         Return condition()
     End Function
 
+    ''' <summary>The control and all controls inside it.</summary>
+    Public Shared Function All(c As Control) As IEnumerable(Of Control)
+        Return {c}.Concat(c.Controls.Cast(Of Control).SelectMany(Function(k) All(k)))
+    End Function
+
     ''' <summary>Raises a control's Click as a mouse click does.</summary>
     Public Shared Sub Click(c As Control)
         GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(c, New Object() {EventArgs.Empty})
