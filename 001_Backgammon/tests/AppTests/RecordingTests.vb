@@ -25,3 +25,75 @@ Public Class RecordingTests
                End Sub)
     End Sub
 End Class
+
+Public Class RecordingControlTests
+    <Fact>
+    Public Sub StopKeepsTheRecordedMoves()
+        Ui.Run(Sub()
+                   StartRunning()
+                   Ui.Answers.Enqueue("stopped by hand")
+                   Ui.Click(Board.pb_rec_record)
+                   Assert.True(CurrentlyRecording)
+                   Roll(3, 1)
+                   MoveFrom(11, Board.Die1)
+                   Ui.Click(Board.pb_rec_stop)
+                   Assert.False(CurrentlyRecording)
+                   Assert.Equal(1, Get_Aantal("select count(*) from Moves where GME_ID=" & RecordingID))
+                   Assert.Equal(1, Get_Aantal("select count(*) from SaveGames where IS_RECORDING=1 and GME_ID is not null and ID=" & RecordingID))
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CancelledDescriptionStartsNoRecording()
+        Ui.Run(Sub()
+                   StartRunning()
+                   Ui.Answers.Enqueue(Nothing)
+                   Ui.Click(Board.pb_rec_record)
+                   Assert.Equal("No description given, recording cancelled.", Ui.Shown.Last())
+                   Assert.False(CurrentlyRecording)
+                   Assert.True(Board.pb_rec_record.Enabled)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ReplayPlaysPausesAndJumps()
+        Ui.Run(Sub()
+                   Dim id = MakeRecording()
+                   Dim ended = Positions()
+                   LoadRecorded(id)
+                   Dim start = Positions()
+                   Board.cmb_play_speed.SelectedIndex = 1
+                   Ui.Click(Board.pb_rec_play)
+                   Assert.True(Ui.WaitFor(Function() CurrentMove = 1))
+                   Ui.Click(Board.pb_rec_pause)
+                   Assert.False(Board.PlayTimer.Enabled)
+                   Ui.Click(Board.pb_rec_move2end)
+                   Assert.Equal(ended, Positions())
+                   Assert.Equal(2, CurrentMove)
+                   Ui.Click(Board.pb_rec_back2start)
+                   Assert.Equal(start, Positions())
+                   Assert.Equal(0, CurrentMove)
+                   Ui.Click(Board.pb_rec_stop)
+                   Assert.False(SessionIsRecording)
+                   Assert.False(Board.grp_progression.Visible)
+                   Assert.True(Waiting4Dice)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ReplayTakesTheRecordedOpponent()
+        Ui.Run(Sub()
+                   StartRunning("Computer Opponent")
+                   Ui.Answers.Enqueue("against the computer")
+                   Ui.Click(Board.pb_rec_record)
+                   Roll(3, 1)
+                   MoveFrom(11, Board.Die1)
+                   Ui.Click(Board.pb_rec_stop)
+                   Dim id = RecordingID
+                   Board.rb_man_to_man.Checked = True
+                   LoadRecorded(id)
+                   Assert.True(Board.rb_vs_computer.Checked)
+                   Assert.Equal("Computer Opponent", Opponent)
+               End Sub)
+    End Sub
+End Class
