@@ -746,7 +746,7 @@ Module MainMod
                     If PlayerCanBearOff("Red") Then
                         Dim Minimumwaarde As Integer = Ogen
                         For i As Integer = 0 To 29
-                            If Pawns(i).Player = "Red" And Pawns(i).MyPointIndex <> 42 AndAlso Pawns(i).MyPointIndex < Minimumwaarde Then
+                            If Pawns(i).Player = "Red" And Pawns(i).MyPointIndex <> 42 AndAlso Pawns(i).MyPointIndex >= 24 - Minimumwaarde Then
                                 'Bearoff possible
                                 Pawns(i).CanMove = True
                             End If
@@ -755,7 +755,7 @@ Module MainMod
                 Case "Black"
                     Dim Maximumwaarde As Integer = Ogen
                     For i As Integer = 0 To 29
-                        If Pawns(i).Player = "Black" And Pawns(i).MyPointIndex <> 42 AndAlso Pawns(i).MyPointIndex > (24 - Maximumwaarde) Then
+                        If PlayerCanBearOff("Black") AndAlso Pawns(i).Player = "Black" And Pawns(i).MyPointIndex <> 42 AndAlso Pawns(i).MyPointIndex < Maximumwaarde Then
                             'Bearoff possible
                             Pawns(i).CanMove = True
                         End If
@@ -867,7 +867,7 @@ Module MainMod
 
                                 'Die1
 
-                                If Die1Dest > 0 Then
+                                If Die1Dest >= 0 Then
                                     If Points(Die1Dest).Player = "Black" Or Points(Die1Dest).Player = "None" Then
                                         Pawns(L).CanMove = True
                                     ElseIf Points(Die1Dest).Player = "Red" And Points(Die1Dest).Value = 1 Then
@@ -877,7 +877,7 @@ Module MainMod
                                 End If
 
                                 'Die2
-                                If Die2Dest > 0 Then
+                                If Die2Dest >= 0 Then
                                     If Points(Die2Dest).Player = "Black" Or Points(Die2Dest).Player = "None" Then
                                         Pawns(L).CanMove = True
                                     ElseIf Points(Die2Dest).Player = "Red" And Points(Die2Dest).Value = 1 Then
@@ -965,7 +965,7 @@ Module MainMod
 
                     Dim Maximumwaarde As Integer = Math.Max(CInt(BackGammon.Die1.Tag), CInt(BackGammon.Die2.Tag))
                     For i As Integer = 0 To 29
-                        If Pawns(i).Player = "Black" And Pawns(i).MyPointIndex <> 42 AndAlso Pawns(i).MyPointIndex <= Maximumwaarde Then
+                        If PlayerCanBearOff("Black") AndAlso Pawns(i).Player = "Black" And Pawns(i).MyPointIndex <> 42 AndAlso Pawns(i).MyPointIndex <= Maximumwaarde Then
                             'Bearoff possible
                             Pawns(i).CanMove = True
                         End If

@@ -1077,6 +1077,7 @@ Module SQL
                 Aantal = 0
             End If
 
+            MySQLDataReader.Close()
             SQLCmd.Dispose()
 
 

@@ -99,8 +99,10 @@ Public Class Savegame
             If HasFailure = True Then
                 Me.Cursor = Cursors.Default
                 doRollBack()
+                Meld("Game not saved. Press Exit to return to the game.")
+            Else
+                Meld("Game succesfully saved with ID " & txt_game_id.Text & ". Press Exit to return to the game.")
             End If
-            Meld("Game succesfully saved with ID " & txt_game_id.Text & ". Press Exit to return to the game.")
             btn_save.Enabled = False
             btn_exit.Enabled = True
             Me.Cursor = Cursors.Default

@@ -11,6 +11,7 @@ Module Play
 
     ''' <summary>New game, person to person (the answer Yes ends a game in session).</summary>
     Sub NewGame(Optional opponent As String = "Human Opponent")
+        If SessionIsRecording Then Ui.Click(Board.pb_rec_stop)
         If opponent = "Human Opponent" Then Board.rb_man_to_man.Checked = True Else Board.rb_vs_computer.Checked = True
         If GameInSession Then Ui.Answers.Enqueue(DialogResult.Yes)
         Ui.Click(Board.pb_new_game)
@@ -27,6 +28,8 @@ Module Play
 
     ''' <summary>What the dice timer does once both dice have rolled.</summary>
     Sub Roll(d1 As Integer, d2 As Integer)
+        Board.pb_red_cross.Parent = Board.pb_park_vink
+        Board.pb_red_cross.Visible = False
         Board.Die1.Tag = d1
         Board.Die2.Tag = d2
         Waiting4Dice = False

@@ -54,6 +54,25 @@ Public Class TurnTests
     End Sub
 
     <Fact>
+    Public Sub BearingOffAllCheckersEndsTheGame()
+        Ui.Run(Sub()
+                   StartRunning()
+                   ResetBoardTest()
+                   For turn = 1 To 4
+                       CurrentPlayer = 0 ' Black passes
+                       Roll(6, 6)
+                       For m = 1 To 4
+                           If GameStage = "Running" Then MoveWith(Board.Die1)
+                       Next
+                   Next
+                   Assert.Equal("15", Board.lbl_redbox_count.Text)
+                   Assert.Equal("Game over, player Red has won the game", Board.txt_info.Text)
+                   Assert.Equal("Idle", GameStage)
+                   Assert.True(Board.pb_crown.Visible)
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ComputerPlaysBlacksTurn()
         Ui.Run(Sub()
                    StartRunning("Computer Opponent")

@@ -54,6 +54,8 @@ Public NotInheritable Class Ui
     Public Shared Sub Run(body As Action)
         Dim err As Exception = Nothing
         If Invoker Is Nothing Then Start()
+        Answers.Clear()
+        Shown.Clear()
         Dim result = Invoker.BeginInvoke(Sub()
                                              Try
                                                  body()
