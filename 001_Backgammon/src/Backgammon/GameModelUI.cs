@@ -34,6 +34,7 @@ namespace Backgammon
         private static readonly Vector2 BOARD_SIZE = new Vector2(1300, 900);
         private const float POINT_WIDTH = 90;
         private const float CHECKER_SIZE = 80;
+        private const float CHECKER_DRAW_SIZE = 74;
         private const int MAX_STACK = 5;
         private const float TOP_Y = 70;
         private const float BOTTOM_Y = 890;
@@ -700,12 +701,12 @@ namespace Backgammon
                 Vector2 pos = GetFieldPosition(player, field, i);
                 if (i == MAX_STACK - 1 && count > MAX_STACK)
                 {
-                    DrawScaled(CheckersHelper.GetOverflowTexture(CheckerStyle(player)), pos, null, CHECKER_SIZE, Color.White);
+                    DrawScaled(CheckersHelper.GetOverflowTexture(CheckerStyle(player)), pos, null, CHECKER_DRAW_SIZE, Color.White);
                     batch.DrawFittedString(count.ToString(), pos, FontMode.Center, (int)CHECKER_SIZE, CheckersHelper.GetOverflowColor(CheckerStyle(player)), "fonts/calibric", (int)CHECKER_SIZE);
                 }
                 else
                 {
-                    DrawScaled(checker, pos, null, CHECKER_SIZE, Color.White);
+                    DrawScaled(checker, pos, null, CHECKER_DRAW_SIZE, Color.White);
                 }
             }
         }
@@ -734,7 +735,7 @@ namespace Backgammon
                 float t = MathHelper.Clamp(stateTime / MOVE_TIME, 0, 1);
                 Vector2 lift = new Vector2(0, from.Y > 480 ? -120 : 120);
                 Vector2 pos = BezierCurveHelper.GetPoint(t, from, from + lift, to + lift, to);
-                DrawScaled(CheckersHelper.GetCheckerTexture(CheckerStyle(moving.Player)), pos, null, CHECKER_SIZE, Color.White);
+                DrawScaled(CheckersHelper.GetCheckerTexture(CheckerStyle(moving.Player)), pos, null, CHECKER_DRAW_SIZE, Color.White);
             }
         }
 
@@ -886,9 +887,11 @@ namespace Backgammon
             // Pages BeginGameInfo1..Backgammons2 carry the texts tutorial1..tutorial33 in order;
             // ShowBlockFields marks the points over the text of BlockedFields.
             int page = CurrentFlow - TutorialFlow.BeginGameInfo1 + (CurrentFlow < TutorialFlow.ShowBlockFields ? 1 : 0);
+            // the page lies on the half of the board away from the dice
+            Vector2 center = new Vector2(gameState.CurrentPlayer == 2 ? 1100 : 500, 480);
             Texture2D panel = AssetHelper.GetTexture("smalldialog");
-            batch.Draw(panel, new Vector2(800, 480), null, Color.White, 0, new Vector2(panel.Width, panel.Height) / 2, new Vector2(900f / panel.Width, 380f / panel.Height), SpriteEffects.None, 1f);
-            batch.DrawWrappedString(game.GetResourceString("tutorial" + page), new Rectangle(400, 320, 800, 320), FontMode.Center, VerticalAlign.Center, BackgammonGame.TextColor, true, AssetHelper.GetBMFont("fonts/calibric"));
+            batch.Draw(panel, center, null, Color.White, 0, new Vector2(panel.Width, panel.Height) / 2, new Vector2(560f / panel.Width, 300f / panel.Height), SpriteEffects.None, 1f);
+            batch.DrawWrappedString(game.GetResourceString("tutorial" + page), Extensions.CalculateRectangle(center, 520, 260), FontMode.Center, VerticalAlign.Center, BackgammonGame.TextColor, true, AssetHelper.GetBMFont("fonts/calibric"));
         }
 
         public override void Draw(GameTime gameTime)
