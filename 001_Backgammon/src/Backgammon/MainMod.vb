@@ -746,7 +746,7 @@ Module MainMod
                     If PlayerCanBearOff("Red") Then
                         Dim Minimumwaarde As Integer = Ogen
                         For i As Integer = 0 To 29
-                            If Pawns(i).Player = "Red" And Pawns(i).MyPointIndex <> 42 AndAlso Pawns(i).MyPointIndex >= 24 - Minimumwaarde Then
+                            If Pawns(i).Player = "Red" And Pawns(i).MyPointIndex <> 42 AndAlso Pawns(i).MyPointIndex < Minimumwaarde Then
                                 'Bearoff possible
                                 Pawns(i).CanMove = True
                             End If
@@ -755,7 +755,7 @@ Module MainMod
                 Case "Black"
                     Dim Maximumwaarde As Integer = Ogen
                     For i As Integer = 0 To 29
-                        If PlayerCanBearOff("Black") AndAlso Pawns(i).Player = "Black" And Pawns(i).MyPointIndex <> 42 AndAlso Pawns(i).MyPointIndex < Maximumwaarde Then
+                        If PlayerCanBearOff("Black") AndAlso Pawns(i).Player = "Black" And Pawns(i).MyPointIndex <> 42 AndAlso Pawns(i).MyPointIndex > (24 - Maximumwaarde) Then
                             'Bearoff possible
                             Pawns(i).CanMove = True
                         End If
