@@ -60,6 +60,15 @@ namespace Backgammon
             SaveGameProgress();
         }
 
+        /// <summary>
+        /// Closing the window saves the game as losing focus does.
+        /// </summary>
+        protected override void OnExiting(object sender, ExitingEventArgs args)
+        {
+            base.OnExiting(sender, args);
+            OnDeactivated(sender, args);
+        }
+
         public void SaveGameProgress()
         {
             AppSettingsManager.AppSettings.StartOnGameScreen = false;

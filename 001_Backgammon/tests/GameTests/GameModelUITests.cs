@@ -45,6 +45,11 @@ namespace GameTests
         {
             OnDeactivated(this, EventArgs.Empty);
         }
+
+        public void CloseWindow()
+        {
+            OnExiting(this, new ExitingEventArgs());
+        }
     }
 
     /// <summary>
@@ -461,8 +466,10 @@ namespace GameTests
             Assert.False(model.TutorialMode);
         }
 
-        [Fact]
-        public void LosingFocusSavesTheMatchAndTheNextStartResumesOnTheBoard()
+        [Theory]
+        [InlineData(false)]
+        [InlineData(true)]
+        public void LosingFocusOrClosingSavesTheMatchAndTheNextStartResumesOnTheBoard(bool close)
         {
             BoardGame game = NewMatch(players: 2, points: 3);
             GameModelUI model = game.Model;
@@ -471,7 +478,10 @@ namespace GameTests
             RunUntil(game, () => model.modelState == ModelState.WaitForMove, g => g.Step());
             var saved = new GameState(model.gameState);
 
-            game.LoseFocus();
+            if (close)
+                game.CloseWindow();
+            else
+                game.LoseFocus();
             Assert.True(AppSettingsManager.AppSettings.StartOnGameScreen);
 
             var next = new BoardGame();
