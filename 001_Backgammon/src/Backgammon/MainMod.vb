@@ -746,7 +746,7 @@ Module MainMod
                     If PlayerCanBearOff("Red") Then
                         Dim Minimumwaarde As Integer = Ogen
                         For i As Integer = 0 To 29
-                            If Pawns(i).Player = "Red" And Pawns(i).MyPointIndex <> 42 AndAlso Pawns(i).MyPointIndex < Minimumwaarde Then
+                            If Pawns(i).Player = "Red" And Pawns(i).MyPointIndex <> 42 AndAlso Pawns(i).MyPointIndex >= 24 - Minimumwaarde Then
                                 'Bearoff possible
                                 Pawns(i).CanMove = True
                             End If
@@ -755,7 +755,7 @@ Module MainMod
                 Case "Black"
                     Dim Maximumwaarde As Integer = Ogen
                     For i As Integer = 0 To 29
-                        If PlayerCanBearOff("Black") AndAlso Pawns(i).Player = "Black" And Pawns(i).MyPointIndex <> 42 AndAlso Pawns(i).MyPointIndex > (24 - Maximumwaarde) Then
+                        If PlayerCanBearOff("Black") AndAlso Pawns(i).Player = "Black" And Pawns(i).MyPointIndex <> 42 AndAlso Pawns(i).MyPointIndex < Maximumwaarde Then
                             'Bearoff possible
                             Pawns(i).CanMove = True
                         End If
@@ -965,7 +965,7 @@ Module MainMod
 
                     Dim Maximumwaarde As Integer = Math.Max(CInt(BackGammon.Die1.Tag), CInt(BackGammon.Die2.Tag))
                     For i As Integer = 0 To 29
-                        If PlayerCanBearOff("Black") AndAlso Pawns(i).Player = "Black" And Pawns(i).MyPointIndex <> 42 AndAlso Pawns(i).MyPointIndex <= Maximumwaarde Then
+                        If PlayerCanBearOff("Black") AndAlso Pawns(i).Player = "Black" And Pawns(i).MyPointIndex <> 42 AndAlso Pawns(i).MyPointIndex < Maximumwaarde Then
                             'Bearoff possible
                             Pawns(i).CanMove = True
                         End If
@@ -1098,7 +1098,7 @@ Module MainMod
                     ' Red's homeboard is point 18 - 23
 
                     For L = 18 To 23
-                        If Points(L).Player = "Red" Or Points(L).Player = "None" Then
+                        If Points(L).Player = "Red" Then
                             NewPointIndex = L + Waarde
                             If NewPointIndex > 23 Then
                                 Aantal = Aantal + 1
@@ -1139,7 +1139,7 @@ Module MainMod
                 If BlackPlayerCanBearOf Then
                     'Black's homeboard is point 0 - 5
                     For L = 5 To 0 Step -1
-                        If Points(L).Player = "Black" Or Points(L).Player = "None" Then
+                        If Points(L).Player = "Black" Then
                             NewPointIndex = L - Waarde
                             If NewPointIndex < 0 Then
                                 Aantal = Aantal + 1
@@ -1326,7 +1326,7 @@ Module MainMod
             For j As Integer = 0 To MinMax.Length - 1
                 ' Several pawns can score 1000 (bear off) with the same die. Only those on the
                 ' highest point index keep that score. The others are rescored by GetLevelValue
-                ' from their own point plus the die value.
+                ' from their own point minus the die value, which is off the board and scores -1000.
                 If MinMax(j).Level1AValue = 1000 Then
                     If Pawns(MinMax(j).PawnID).MyPointIndex > High Then High = Pawns(MinMax(j).PawnID).MyPointIndex
                 End If
@@ -1337,7 +1337,7 @@ Module MainMod
                     If Pawns(MinMax(j).PawnID).MyPointIndex = High Then
                         'keep the bear off value
                     Else
-                        MinMax(j).Level1AValue = GetLevelValue(Pawns(MinMax(j).PawnID).MyPointIndex + MinMax(j).Die1Value, Pawns(MinMax(j).PawnID).MyPointIndex)
+                        MinMax(j).Level1AValue = GetLevelValue(Pawns(MinMax(j).PawnID).MyPointIndex - MinMax(j).Die1Value, Pawns(MinMax(j).PawnID).MyPointIndex)
                     End If
                 End If
             Next
@@ -1367,7 +1367,7 @@ Module MainMod
                 If MinMax(j).Level1BValue = 1000 Then
                     If Pawns(MinMax(j).PawnID).MyPointIndex <> High Then
                         'reset the originating values
-                        MinMax(j).Level1BValue = GetLevelValue((Pawns(MinMax(j).PawnID).MyPointIndex + MinMax(j).Die2Value), Pawns(MinMax(j).PawnID).MyPointIndex)
+                        MinMax(j).Level1BValue = GetLevelValue((Pawns(MinMax(j).PawnID).MyPointIndex - MinMax(j).Die2Value), Pawns(MinMax(j).PawnID).MyPointIndex)
                     End If
 
                 End If
@@ -2354,8 +2354,8 @@ Post_checklocatie:
     ''' <summary>
     ''' Ends the current turn. It switches CurrentPlayer between 0 and 1, parks the die cross and
     ''' resets both players' dice values to -1. Against the computer, Red then waits for a dice
-    ''' click, while Black's whole turn is started within this call through BlackDoesDie1 and
-    ''' doBlack.
+    ''' click, while Black's roll is started within this call through BlackDoesDie1; the roll's
+    ''' timer then plays Black's turn.
     ''' </summary>
     Sub SwapPlayers()
         UnselectAllCheckers()   'De-select all Pawns
@@ -2396,9 +2396,6 @@ Post_checklocatie:
             BackGammon.txt_info.Text = "Computer Player " & PlayerSequence(CurrentPlayer).MyColor & " throws dice."
             Waiting4Dice = True
             BackGammon.BlackDoesDie1()
-            ' Lets the die images repaint before doBlack calculates.
-            Application.DoEvents()
-            doBlack()
 
         End If
 

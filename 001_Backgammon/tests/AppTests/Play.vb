@@ -81,6 +81,27 @@ Module Play
         MoveFrom(17, Board.Die1)
     End Sub
 
+    ''' <summary>A turn of player who (0 Red, 1 Black) with these dice while the other waits: the
+    ''' checkers on the points given move in turn, the first with Die1, the rest with Die2 (Die1 on a double).</summary>
+    Sub PlayTurn(who As Integer, d1 As Integer, d2 As Integer, ParamArray froms() As Integer)
+        CurrentPlayer = who
+        Roll(d1, d2)
+        For m = 0 To froms.Length - 1
+            MoveFrom(froms(m), If(m = 0 OrElse d1 = d2, Board.Die1, Board.Die2))
+        Next
+    End Sub
+
+    ''' <summary>All fifteen Black checkers brought to Black's 6-point (index 5); Red as at the start.</summary>
+    Sub BlackHome()
+        StartRunning()
+        PlayTurn(1, 4, 4, 23, 19, 23, 19)
+        PlayTurn(1, 5, 5, 15, 10, 15, 10)
+        PlayTurn(1, 5, 5, 12, 12, 12, 12)
+        PlayTurn(1, 2, 2, 7, 7, 7, 7)
+        PlayTurn(1, 3, 2, 12, 7)
+        PlayTurn(1, 2, 2, 9, 7, 7, 7)
+    End Sub
+
     ''' <summary>Loads a recording through File > Load Recorded Game.</summary>
     Sub LoadRecorded(id As Integer)
         Ui.Answers.Enqueue(New Action(Of Form)(Sub(f)

@@ -49,6 +49,95 @@ Public Class RuleTests
     End Sub
 
     <Fact>
+    Public Sub BlacksFivesDoNotBearOffFromTheSixPoint()
+        Ui.Run(Sub()
+                   BlackHome()
+                   PlayTurn(1, 4, 4, 5, 5, 5, 5)
+                   ' from 6, a 5 lands on Red's two on 1 and does not reach off
+                   PlayTurn(1, 5, 5)
+                   Assert.False(Top("Black", 5).CanMove)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub NoMoveIsCountedFromAnEmptyHomePoint()
+        Ui.Run(Sub()
+                   ' all Red on 22: a 2 lands on Black's two on 24 and does not reach off
+                   StartRunning()
+                   ResetBoardTest()
+                   PlayTurn(0, 2, 2, 22, 22, 19, 19)
+                   For t = 1 To 3
+                       PlayTurn(0, 2, 1, 19, 20)
+                   Next
+                   PlayTurn(0, 2, 2)
+                   Assert.Contains("Player Red has no possible moves and looses this turn.", Ui.Shown)
+                   ' all Black on 6: a 5 lands on Red's two on 1 and does not reach off
+                   BlackHome()
+                   PlayTurn(1, 5, 5)
+                   Assert.Contains("Player Black has no possible moves and looses this turn.", Ui.Shown)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TheDieLeftInARestoredGameBearsOff()
+        Ui.Run(Sub()
+                   Dim save = Function(text As String)
+                                  Dim id = ""
+                                  Ui.Answers.Enqueue(New Action(Of Form)(Sub(f)
+                                                                             Dim s = CType(f, Savegame)
+                                                                             id = s.txt_game_id.Text
+                                                                             s.txt_description.Text = text
+                                                                             Ui.Click(s.btn_save)
+                                                                             Ui.Click(s.btn_exit)
+                                                                         End Sub))
+                                  Board.ToolStripMenuItem2.PerformClick()
+                                  Return id
+                              End Function
+                   Dim restore = Sub(id As String)
+                                     Ui.Answers.Enqueue(DialogResult.Yes)
+                                     Ui.Answers.Enqueue(New Action(Of Form)(Sub(f)
+                                                                                Dim r = CType(f, Restoregame)
+                                                                                r.txt_game_id.Text = id
+                                                                                Ui.Click(r.btn_restore)
+                                                                                Ui.Click(r.btn_exit)
+                                                                            End Sub))
+                                     Board.ToolStripMenuItem3.PerformClick()
+                                 End Sub
+                   ' each game is saved after its first die, with all its checkers home
+                   BlackHome()
+                   PlayTurn(1, 3, 6, 5)
+                   Dim black = save("Black has a 6 left")
+                   StartRunning()
+                   ResetBoardTest()
+                   PlayTurn(0, 1, 3, 21)
+                   Dim red = save("Red has a 3 left")
+                   ' the last turn is played at the start, where neither player can bear off
+                   StartRunning()
+                   Roll(3, 1)
+                   restore(red)
+                   Assert.True(Top("Red", 22).CanMove)
+                   restore(black)
+                   Assert.True(Top("Black", 5).CanMove)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ComputerBearsOffOnlyItsBackmostChecker()
+        Ui.Run(Sub()
+                   For Each dice In {({4, 1}), ({1, 4})}
+                       BlackHome()
+                       ' Red's two leave Black's 1-point; Black keeps one checker on its 4- and one on its 2-point
+                       PlayTurn(0, 4, 4, 0, 4, 0, 4)
+                       PlayTurn(1, 4, 2, 5, 5)
+                       ' against the computer, the 4 (Die1, then Die2) bears off from 4, not from 2 below it
+                       Board.rb_vs_computer.Checked = True
+                       PlayTurn(1, dice(0), dice(1))
+                       Assert.Contains("Black played " & Chr(9) & "04-Off board", Board.lst_history.Items.Cast(Of String))
+                   Next
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub FailedSaveIsNotReportedAsSaved()
         Ui.Run(Sub()
                    StartRunning()

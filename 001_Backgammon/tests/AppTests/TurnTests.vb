@@ -87,6 +87,22 @@ Public Class TurnTests
     End Sub
 
     <Fact>
+    Public Sub ComputerWaitsForItsOwnRoll()
+        Ui.Run(Sub()
+                   StartRunning()
+                   PlayTurn(0, 3, 1, 11, 16)
+                   PlayTurn(1, 6, 2, 23, 7)
+                   ' Red's checker hit on 18 cannot enter on Black's 6-point with 6-6
+                   Board.rb_vs_computer.Checked = True
+                   Dim black = Function() String.Join(",", Pawns.Skip(15).Select(Function(p) p.MyPointIndex))
+                   Dim before = black()
+                   PlayTurn(0, 6, 6)
+                   Assert.Equal(before, black())
+                   Assert.True(Ui.WaitFor(Function() PlayerSequence(CurrentPlayer).MyColor = "Red" AndAlso Waiting4Dice))
+               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub OpponentAndPlaySpeedChoicesAreSaved()
         Ui.Run(Sub()
                    Board.rb_vs_computer.Checked = True
