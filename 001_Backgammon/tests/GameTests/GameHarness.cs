@@ -1,4 +1,5 @@
 using System;
+using System.Collections.Generic;
 using System.IO;
 using Android.App;
 using Android.Widget;
@@ -25,6 +26,17 @@ namespace GameTests
         private bool back;
         private TimeSpan total;
 
+        /// <summary>
+        /// Every game the tests started, kept for the whole run as the one game of a program is: a game left to the
+        /// garbage collector has MonoGame's finalizers destroy its window and quit SDL on the finalizer thread, under
+        /// a later test's game; disposing one shuts the sound down under the sounds AssetHelper keeps.
+        /// </summary>
+        private static readonly List<TestGame> started = new List<TestGame>();
+
+        public TestGame()
+        {
+            started.Add(this);
+        }
 
         protected override TouchCollection ReadTouches() => touches;
         protected override Vector2? ReadPointer() => null;
