@@ -20,23 +20,18 @@ namespace Com.Amazon.Device.Ads
 
     public class AdError { }
 
-    public interface IAdListener
-    {
-        void OnAdFailedToLoad(IAd ad, AdError error);
-    }
-
-    public class DefaultAdListener : IAdListener
+    public class DefaultAdListener
     {
         public virtual void OnAdFailedToLoad(IAd ad, AdError error) { }
     }
 
     public class AdLayout : View, IAd
     {
-        private IAdListener listener;
+        private DefaultAdListener listener;
 
         public AdLayout(Activity activity, AdSize adSize) : base(activity) { }
 
-        public void SetListener(IAdListener listener) { this.listener = listener; }
+        public void SetListener(DefaultAdListener listener) { this.listener = listener; }
 
         public bool LoadAd()
         {

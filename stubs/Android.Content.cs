@@ -60,9 +60,8 @@ namespace Android.Content
 
     public class IntentFilter
     {
-        private readonly List<string> actions = new List<string>();
-        public IntentFilter(string action) { actions.Add(action); }
-        public void AddAction(string action) { actions.Add(action); }
+        public IntentFilter(string action) { }
+        public void AddAction(string action) { }
     }
 
     public abstract class BroadcastReceiver
@@ -75,8 +74,8 @@ namespace Android.Content.PM
 {
     [Flags]
     public enum ConfigChanges { Keyboard = 0x10, KeyboardHidden = 0x20, Orientation = 0x80 }
-    public enum LaunchMode { Multiple, SingleTop, SingleTask, SingleInstance }
-    public enum ScreenOrientation { Unspecified = -1, Landscape = 0, Portrait = 1 }
+    public enum LaunchMode { SingleInstance = 3 }
+    public enum ScreenOrientation { Landscape = 0 }
 
     public class PackageManager
     {

@@ -14,7 +14,7 @@ namespace Android.Views
 {
     public enum ViewStates { Visible = 0, Invisible = 4, Gone = 8 }
     public enum ScrollbarStyles { InsideOverlay = 0 }
-    public enum MotionEventActions { Down = 0, Up = 1, Move = 2, Cancel = 3 }
+    public enum MotionEventActions { Down = 0 }
 
     public class MotionEvent
     {
@@ -34,7 +34,6 @@ namespace Android.Views
         public ViewStates Visibility { get; set; }
         public bool VerticalScrollBarEnabled { get; set; }
         public ScrollbarStyles ScrollBarStyle { get; set; }
-        public ViewGroup.LayoutParams LayoutParameters { get; set; }
         public bool IsAttachedToWindow { get; private set; }
 
         protected virtual void OnAttachedToWindow() { }
@@ -74,7 +73,6 @@ namespace Android.Views
             if (child == null) return;
             lock (UiThread.Lock)
             {
-                if (layoutParams != null) child.LayoutParameters = layoutParams;
                 children.Add(child);
                 if (IsAttachedToWindow) child.DispatchAttachedToWindow();
             }
@@ -105,15 +103,7 @@ namespace Android.Views
         public class LayoutParams
         {
             public const int MatchParent = -1;
-            public int Width;
-            public int Height;
-            public LayoutParams(int width, int height) { Width = width; Height = height; }
-        }
-
-        public class MarginLayoutParams : LayoutParams
-        {
-            public MarginLayoutParams(int width, int height) : base(width, height) { }
-            public void SetMargins(int left, int top, int right, int bottom) { }
+            public LayoutParams(int width, int height) { }
         }
     }
 }
@@ -128,10 +118,11 @@ namespace Android.Widget
     {
         public RelativeLayout(Context context) : base(context) { }
 
-        public new class LayoutParams : MarginLayoutParams
+        public new class LayoutParams : ViewGroup.LayoutParams
         {
             public LayoutParams(int width, int height) : base(width, height) { }
             public void AddRule(LayoutRules verb) { }
+            public void SetMargins(int left, int top, int right, int bottom) { }
         }
     }
 
@@ -144,12 +135,12 @@ namespace Android.Widget
 
     public class TextView : View
     {
-        public enum BufferType { Normal, Spannable, Editable }
+        public enum BufferType { Spannable = 1 }
 
         public TextView(Context context) : base(context) { }
 
         public string Text { get; private set; }
-        public IMovementMethod MovementMethod { get; set; }
+        public ScrollingMovementMethod MovementMethod { get; set; }
 
         public void SetText(ISpanned text, BufferType type) { Text = text?.ToString(); }
         public void SetTextColor(ColorStateList colors) { }

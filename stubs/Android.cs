@@ -110,11 +110,10 @@ namespace Android.Text
 
 namespace Android.Text.Method
 {
-    public interface IMovementMethod { }
-    public class ScrollingMovementMethod : IMovementMethod { }
+    public class ScrollingMovementMethod { }
 }
 
 namespace Android.Util
 {
-    public enum ComplexUnitType { Px = 0, Dip = 1, Sp = 2, Pt = 3, In = 4, Mm = 5 }
+    public enum ComplexUnitType { Pt = 3 }
 }

@@ -13,14 +13,12 @@ namespace Salad
     /// </summary>
     public class Asset
     {
-        public string Name;
         public LoadType LoadType;
         public bool Demanded;
         public Texture2D Texture;
 
-        public Asset(string name, LoadType loadType)
+        public Asset(LoadType loadType)
         {
-            Name = name;
             LoadType = loadType;
         }
     }
@@ -51,7 +49,7 @@ namespace Salad
         {
             Asset asset;
             if (!assets.TryGetValue(name, out asset))
-                assets[name] = asset = new Asset(name, loadType);
+                assets[name] = asset = new Asset(loadType);
             return asset;
         }
 

@@ -13,10 +13,10 @@ namespace Salad
         public string ButtonTex { get; set; }
         public Vector2 Center { get; set; }
         public Vector2 OrigCenter { get; private set; }
-        public string Text { get; set; }
-        public string Font { get; set; }
-        public string Sound { get; set; }
-        public float Scale { get; set; }
+        public string Text { get; private set; }
+        public string Font { get; private set; }
+        public string Sound { get; private set; }
+        public float Scale { get; private set; }
 
         /// <param name="pressedTex">unused: always null</param>
         /// <param name="textColor">unused: always null</param>

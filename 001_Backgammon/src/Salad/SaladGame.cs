@@ -35,7 +35,6 @@ namespace Salad
 
         private const float TRANSITION_SECONDS = 0.25f;
 
-        protected GraphicsDeviceManager graphics;
         internal SaladSpriteBatch batch;
         private readonly Dictionary<string, SaladGameComponent> components = new Dictionary<string, SaladGameComponent>();
         private readonly List<AssetLoad> loadSteps = new List<AssetLoad>();
@@ -50,7 +49,7 @@ namespace Salad
 
         public SaladGame()
         {
-            graphics = new GraphicsDeviceManager(this) { PreferredBackBufferWidth = 1280, PreferredBackBufferHeight = 768 };
+            GraphicsDeviceManager graphics = new GraphicsDeviceManager(this) { PreferredBackBufferWidth = 1280, PreferredBackBufferHeight = 768 };
             IsMouseVisible = true;
             screenSize = new Point(graphics.PreferredBackBufferWidth, graphics.PreferredBackBufferHeight);
         }

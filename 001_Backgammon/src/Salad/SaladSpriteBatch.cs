@@ -135,9 +135,7 @@ namespace Salad
         /// </summary>
         public void DrawFittedString(string text, Vector2 pos, FontMode mode, int width, Color color, string fontName)
         {
-            BMFont font = AssetHelper.GetBMFont(fontName);
-            int height = font.Font.LineHeight;
-            DrawWrappedString(text, new Rectangle((int)(pos.X - width / 2), (int)(pos.Y - height / 2), width, height), FontMode.Center, VerticalAlign.Center, color, false, font);
+            Backgammon.Extensions.DrawFittedString(this, text, pos, mode, width, color, fontName, AssetHelper.GetBMFont(fontName).Font.LineHeight);
         }
     }
 }
