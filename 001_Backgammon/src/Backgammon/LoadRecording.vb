@@ -19,8 +19,8 @@ Public Class LoadRecording
     End Sub
 
     ''' <summary>
-    ''' Lists the recordings: the SaveGames rows marked IS_RECORDING, whose ID is the GME_ID of
-    ''' their moves. Newest recordings come first.
+    ''' Lists the finished recordings: the SaveGames rows marked IS_RECORDING whose GME_ID links
+    ''' their end row, as the replay needs; their ID is the GME_ID of their moves. Newest come first.
     ''' </summary>
     Private Sub LoadRecording_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         btn_load.Enabled = False
@@ -31,7 +31,7 @@ Public Class LoadRecording
             End If
             Dim cmd As SQLiteCommand = Connect.CreateCommand()
             cmd.CommandText = "select cast(ID as text), cast(TIMESTAMP as text), DESCRIPTION from SaveGames " & _
-                "where IS_RECORDING=TRUE order by id DESC"
+                "where IS_RECORDING=TRUE and GME_ID is not null order by id DESC"
             Using reader As SQLiteDataReader = cmd.ExecuteReader
                 While reader.Read
                     lv.Items.Add(New ListViewItem(New String() {reader.GetString(0), reader.GetString(1), reader.GetString(2)}))
@@ -70,6 +70,9 @@ Public Class LoadRecording
     Private Sub btn_load_Click(sender As Object, e As EventArgs) Handles btn_load.Click
         Dim found As Boolean
         Cursor = Cursors.AppStarting
+        ' A replay that is running ends before another recording is loaded over it.
+        BackGammon.PlayTimer.Enabled = False
+        SessionIsRecording = False
         Recording_GME_ID = CInt(txt_game_id.Text)
         RecordingID = Recording_GME_ID
         ' LoadRecordedMoves leaves the array untouched when there are no moves.

@@ -24,6 +24,49 @@ Public Class RecordingTests
                    Assert.Equal(ended, Positions())
                End Sub)
     End Sub
+
+    <Fact>
+    Public Sub UnfinishedRecordingIsNotListed()
+        Ui.Run(Sub()
+                   Dim finished = MakeRecording()
+                   Ui.Answers.Enqueue("left unfinished")
+                   Ui.Click(Board.pb_rec_record)
+                   Roll(3, 1)
+                   MoveWith(Board.Die1)
+                   Dim unfinished = RecordingID
+                   Dim listed As List(Of String) = Nothing
+                   Ui.Answers.Enqueue(New Action(Of Form)(Sub(f)
+                                                              Dim l = CType(f, LoadRecording)
+                                                              listed = l.lv.Items.Cast(Of ListViewItem).Select(Function(i) i.Text).ToList()
+                                                              Ui.Click(l.btn_exit)
+                                                          End Sub))
+                   Board.ToolStripMenuItem5.PerformClick()
+                   Assert.Contains(finished.ToString, listed)
+                   Assert.DoesNotContain(unfinished.ToString, listed)
+               End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub LoadingDuringAReplayLeavesTheNewRecordingAtItsStart()
+        Ui.Run(Sub()
+                   Dim first = MakeRecording()
+                   StartRunning("Computer Opponent")
+                   Ui.Answers.Enqueue("against the computer")
+                   Ui.Click(Board.pb_rec_record)
+                   Roll(3, 1)
+                   MoveFrom(11, Board.Die1)
+                   Ui.Click(Board.pb_rec_stop)
+                   Dim second = RecordingID
+                   LoadRecorded(first)
+                   Board.cmb_play_speed.SelectedIndex = 1
+                   Ui.Click(Board.pb_rec_play)
+                   Assert.True(Ui.WaitFor(Function() CurrentMove = 1))
+                   LoadRecorded(second)
+                   Assert.False(Board.PlayTimer.Enabled)
+                   Assert.Equal(0, CurrentMove)
+                   Assert.True(Board.rb_vs_computer.Checked)
+               End Sub)
+    End Sub
 End Class
 
 Public Class RecordingControlTests
