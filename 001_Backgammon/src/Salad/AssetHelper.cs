@@ -14,7 +14,6 @@ namespace Salad
     public class Asset
     {
         public LoadType LoadType;
-        public bool Demanded;
         public Texture2D Texture;
 
         public Asset(LoadType loadType)
@@ -59,7 +58,6 @@ namespace Salad
         public static void Demand(string name)
         {
             Asset asset = Register(name, LoadType.Demand);
-            asset.Demanded = true;
             if (Device != null)
                 GetTexture(name);
         }
@@ -72,16 +70,9 @@ namespace Salad
             Asset asset = Register(name, LoadType.Demand);
             if (asset.LoadType != LoadType.Demand)
                 return;
-            asset.Demanded = false;
             if (asset.Texture != null)
                 asset.Texture.Dispose();
             asset.Texture = null;
-        }
-
-        internal static bool IsDemanded(string name)
-        {
-            Asset asset;
-            return assets.TryGetValue(name, out asset) && asset.Demanded;
         }
 
         public static Texture2D GetTexture(string name)

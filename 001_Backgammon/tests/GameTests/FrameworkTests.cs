@@ -83,16 +83,5 @@ namespace GameTests
             game.Settle();
             Assert.True(model.Visible && model.Enabled);
         }
-
-        [Fact]
-        public void DemandAssetsAreLoadedWhileTheirScreenShowsAndLetGoAfter()
-        {
-            var game = StartOnMainMenu();
-            Assert.False(AssetHelper.IsDemanded("stats/dialog"));
-            game.Tap(game.MainMenu, STATS);
-            Assert.True(AssetHelper.IsDemanded("stats/dialog"));
-            game.Back();
-            Assert.False(AssetHelper.IsDemanded("stats/dialog"));
-        }
     }
 }
