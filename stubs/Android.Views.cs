@@ -143,6 +143,9 @@ namespace Android.Widget
         public ScrollingMovementMethod MovementMethod { get; set; }
 
         public void SetText(ISpanned text, BufferType type) { Text = text?.ToString(); }
+
+        /// <summary>Android's renderer is not rebuilt: the text a shown TextView holds is written to standard output.</summary>
+        protected override void OnAttachedToWindow() { if (Text != null) System.Console.WriteLine(Text); }
         public void SetTextColor(ColorStateList colors) { }
         public void SetTextSize(ComplexUnitType unit, float size) { }
     }

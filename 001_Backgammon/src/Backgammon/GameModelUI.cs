@@ -199,6 +199,8 @@ namespace Backgammon
             availableMoves.Clear();
             roundDialogShown = false;
             showTutorialInfo = false;
+            // a tutorial quit while paused leaves the flag set; the next game is not paused
+            TutorialPaused = false;
             stateTime = whoFirstTime = 0;
         }
 
@@ -274,7 +276,9 @@ namespace Backgammon
             PlaceButtons();
             // an open dialog is updated here in the board's place
             base.Update(gameTime);
-            UpdateBoard(gameTime);
+            // a dialog's button that left the board opens nothing on it in the same frame
+            if (Enabled)
+                UpdateBoard(gameTime);
             PlaceButtons();
         }
 

@@ -161,8 +161,10 @@ namespace Backgammon {
 							if (!string.IsNullOrEmpty(name)) {
 								if (PlayerToEdit == 0) {
 									AppSettingsManager.AppSettings.PlayerName1 = name;
+									AppSettingsManager.AppSettings.ChangedNameAlready = true;
 								} else {
 									AppSettingsManager.AppSettings.PlayerName2 = name;
+									AppSettingsManager.AppSettings.ChangedSecondNameAlready = true;
 								}
 							}
 						}, null); 

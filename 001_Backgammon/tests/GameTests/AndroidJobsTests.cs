@@ -16,7 +16,7 @@ namespace GameTests
     [Collection("Game")]
     public class AndroidJobsTests : GameTestBase
     {
-        const int PLAY = 0, PLAYER_INFO_1 = 3, NAME = 1;
+        const int PLAY = 0, PLAYER_INFO_1 = 3, NAME = 1, AVATAR_2 = 3;
 
         [Fact]
         public void TheReviewPromptOpensTheAppStoreOnce()
@@ -54,6 +54,11 @@ namespace GameTests
             game.Tap(dialog, NAME);
 
             for (int i = 0; i < 500 && AppSettingsManager.AppSettings.PlayerName1 != "Mia"; i++) Thread.Sleep(20);
+            Assert.Equal("Mia", AppSettingsManager.AppSettings.PlayerName1);
+
+            // an avatar picked afterwards keeps the name typed
+            game.Tap(dialog, AVATAR_2);
+            Assert.Equal(1, AppSettingsManager.AppSettings.AvatarIndex1);
             Assert.Equal("Mia", AppSettingsManager.AppSettings.PlayerName1);
         }
     }

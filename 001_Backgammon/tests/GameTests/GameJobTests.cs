@@ -1,3 +1,5 @@
+using System;
+using System.IO;
 using System.Linq;
 using System.Reflection;
 using Android.Content;
@@ -119,13 +121,19 @@ namespace GameTests
         {
             var game = StartOnMainMenu();
             RelativeLayout root = MainActivity.Instance.RootLayout;
+            // the activity's window, as OnCreate shows it; a shown TextView writes its text to standard output
+            MainActivity.Instance.SetContentView(root);
             int views = root.ChildCount;
+            TextWriter stdout = Console.Out;
+            var shown = new StringWriter();
+            Console.SetOut(shown);
 
             game.Tap(game.MainMenu, HELP);
+            Console.SetOut(stdout);
             Assert.True(game.MainMenu.instructionsDialog.Visible);
-            var text = Assert.IsType<TextView>(root.GetChildAt(root.ChildCount - 1));
-            Assert.Contains(game.GetResourceString("InstrTitle"), text.Text);
-            Assert.Contains(game.GetResourceString("InstrPara6"), text.Text);
+            Assert.IsType<TextView>(root.GetChildAt(root.ChildCount - 1));
+            Assert.Contains(game.GetResourceString("InstrTitle"), shown.ToString());
+            Assert.Contains(game.GetResourceString("InstrPara6"), shown.ToString());
 
             game.Tap(game.MainMenu.instructionsDialog, 0);
             Assert.False(game.MainMenu.instructionsDialog.Visible);
@@ -207,6 +215,9 @@ namespace GameTests
         {
             var game = StartOnMainMenu();
             var model = (GameModelUI)game["gameModel"];
+            // a data folder that does not exist yet, as on a new machine
+            string data = Path.Combine(Environment.GetEnvironmentVariable("XDG_DATA_HOME"), "new");
+            Environment.SetEnvironmentVariable("XDG_DATA_HOME", data);
             AppSettingsManager.AppSettings.PlayerCount = 2;
             AppSettingsManager.AppSettings.PlayerName2 = "Dina";
             AppSettingsManager.AppSettings.ScoreToPlayTo = 5;
@@ -217,6 +228,7 @@ namespace GameTests
             AppSettingsManager.AppSettings.PlayerName2 = null;
             AppSettingsManager.LoadSettings();
 
+            Assert.True(File.Exists(Path.Combine(data, "Salad", "AppSettings.xml")));
             Assert.Equal("Dina", AppSettingsManager.AppSettings.PlayerName2);
             Assert.False(AppSettingsManager.SaladSettings.SFXEnabled);
             var loaded = new GameModelUI(game);

@@ -64,6 +64,7 @@ namespace GameTests
         private static readonly Vector2 ConfirmYesButton = new Vector2(650, 610);
         private static readonly Vector2 ContinueButton = new Vector2(1150, 895);
         private static readonly Vector2 WelcomeYesButton = new Vector2(950, 660);
+        private static readonly Vector2 WelcomeNoButton = new Vector2(650, 660);
         private static readonly Vector2 CongratulationOkButton = new Vector2(800, 660);
         private const int ROLL = 0, DOUBLE = 1, UNDO = 2;
 
@@ -96,10 +97,15 @@ namespace GameTests
                 s.DoublingCube = cube;
                 s.CrawfordRule = crawford;
             });
+            StartMatch(game);
+            return game;
+        }
+
+        private static void StartMatch(BoardGame game)
+        {
             game.Model.NewGame();
             game.StartTransition("gameModel");
             game.Step(60);
-            return game;
         }
 
         private static void RunUntil(BoardGame game, Func<bool> done, Action<BoardGame> act, int maxSteps = 200000)
@@ -464,6 +470,40 @@ namespace GameTests
             game.Tap(CongratulationOkButton);
             Assert.True(AppSettingsManager.AppSettings.TutorialPassed);
             Assert.False(model.TutorialMode);
+
+            // the next game starts at its opening roll, with no dialog left from the tutorial
+            game.Settle();
+            StartMatch(game);
+            Assert.Same(model.initialRollDialog, model.ActiveChild);
+        }
+
+        [Fact]
+        public void DecliningTheTutorialLeavesTheFirstGameAtItsOpeningRoll()
+        {
+            BoardGame game = Launch();
+            game.Tap(WelcomeNoButton);
+            game.Settle();
+            Assert.True(game.MainMenu.Visible);
+
+            StartMatch(game);
+            Assert.Same(game.Model.initialRollDialog, game.Model.ActiveChild);
+        }
+
+        [Fact]
+        public void QuittingTheTutorialLeavesTheNextGamesRollButton()
+        {
+            BoardGame game = Launch(s => s.PlayerCount = 2);
+            GameModelUI model = game.Model;
+            game.Tap(WelcomeYesButton);
+            game.Back();
+            game.Tap(Assert.IsType<SkipTutorialConfirmDialog>(model.initialRollDialog.ActiveChild), 1);
+            game.Settle();
+            Assert.True(game.MainMenu.Visible);
+
+            StartMatch(game);
+            RunUntil(game, () => model.modelState == ModelState.DiceRoll && !model.IsDiceRolling && model.ActiveChild == null, Act, 5000);
+            game.Tap(ButtonCenter(model, ROLL));
+            Assert.True(model.IsDiceRolling);
         }
 
         [Theory]
@@ -495,6 +535,29 @@ namespace GameTests
             Move move = FirstMove(resumed);
             MoveByTaps(next, move);
             Assert.Equal(ModelState.AnimateMove, resumed.modelState);
+        }
+
+        [Fact]
+        public void UndoAfterAResumeTakesBackTheLastMoveFirst()
+        {
+            BoardGame game = NewMatch(players: 2);
+            GameModelUI model = game.Model;
+            OpeningRoll(game);
+            // a double keeps the turn open after two moves
+            model.gameState.DiceHops.Clear();
+            model.gameState.DiceHops.AddRange(new[] { 2, 2, 2, 2 });
+            model.CurrentDices = new List<int> { 2, 2 };
+            MoveByTaps(game, FirstMove(model));
+            RunUntil(game, () => model.modelState == ModelState.WaitForMove, g => g.Step());
+            var afterFirst = new GameState(model.gameState);
+            MoveByTaps(game, FirstMove(model));
+            RunUntil(game, () => model.modelState == ModelState.WaitForMove, g => g.Step());
+            game.CloseWindow();
+
+            var next = new BoardGame();
+            next.Settle();
+            next.Tap(ButtonCenter(next.Model, UNDO));
+            Assert.True(afterFirst.Equals(next.Model.gameState));
         }
 
         #region Rules the board rests on

@@ -743,10 +743,9 @@ namespace Backgammon.GameModel
 			TutorialMode = (bool)dict ["TutorialMode"];
 			CurrentFlow = (TutorialFlow)Convert.ToInt32(dict ["CurrentFlow"]);
 			TutorialPaused = (bool)dict ["TutorialPaused"];
-			// Stack enumerates top-first, so the saved list holds the newest state first; building
-			// a Stack from it pushes that state first, which leaves the oldest state on top after
-			// reload.
-			history = new Stack<GameState>((List<GameState>)dict ["history"]);
+			// Stack enumerates top-first, so the saved list holds the newest state first; the stack
+			// is rebuilt from the oldest state, which leaves the newest on top again.
+			history = new Stack<GameState>(System.Linq.Enumerable.Reverse((List<GameState>)dict ["history"]));
 			// RoundTime is saved as ticks in a long, so the cast requires the stored value to be a
 			// boxed long. A value boxed as another integer type would make it throw.
 			RoundTime = TimeSpan.FromTicks ((long)dict ["RoundTime"]);
