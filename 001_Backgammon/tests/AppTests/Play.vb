@@ -118,8 +118,8 @@ Module Play
     End Function
 
     ''' <summary>A recording of Red's first two moves, ended as closing the window ends it.</summary>
-    Function MakeRecording() As Integer
-        StartRunning()
+    Function MakeRecording(Optional opponent As String = "Human Opponent") As Integer
+        StartRunning(opponent)
         Ui.Answers.Enqueue("two moves")
         Ui.Click(Board.pb_rec_record)
         Roll(3, 1)

@@ -50,13 +50,7 @@ Public Class RecordingTests
     Public Sub LoadingDuringAReplayLeavesTheNewRecordingAtItsStart()
         Ui.Run(Sub()
                    Dim first = MakeRecording()
-                   StartRunning("Computer Opponent")
-                   Ui.Answers.Enqueue("against the computer")
-                   Ui.Click(Board.pb_rec_record)
-                   Roll(3, 1)
-                   MoveFrom(11, Board.Die1)
-                   Ui.Click(Board.pb_rec_stop)
-                   Dim second = RecordingID
+                   Dim second = MakeRecording("Computer Opponent")
                    LoadRecorded(first)
                    Board.cmb_play_speed.SelectedIndex = 1
                    Ui.Click(Board.pb_rec_play)
@@ -126,13 +120,7 @@ Public Class RecordingControlTests
     <Fact>
     Public Sub ReplayTakesTheRecordedOpponent()
         Ui.Run(Sub()
-                   StartRunning("Computer Opponent")
-                   Ui.Answers.Enqueue("against the computer")
-                   Ui.Click(Board.pb_rec_record)
-                   Roll(3, 1)
-                   MoveFrom(11, Board.Die1)
-                   Ui.Click(Board.pb_rec_stop)
-                   Dim id = RecordingID
+                   Dim id = MakeRecording("Computer Opponent")
                    Board.rb_man_to_man.Checked = True
                    LoadRecorded(id)
                    Assert.True(Board.rb_vs_computer.Checked)

@@ -3,6 +3,8 @@ Public Class StartTests
     Public Sub MainFormOpensWithItsSettings()
         Ui.Run(Sub()
                    My.MyProject.Forms.BackGammon = Nothing
+                   ' as at a program start: no replay left loaded by an earlier test
+                   SessionIsRecording = False
                    My.MySettings.Default.Opponent = "Human Opponent"
                    My.MySettings.Default.PlaySpeed = "2"
                    Dim b = Ui.Board
