@@ -12,8 +12,7 @@ Partial Public Class BackGammon
         LogDir = IO.Path.Combine(My.Application.Info.DirectoryPath, "log")
         ' The log file name joins year, month, day, hour, minute and second with no separators, so
         ' each run gets its own debug log in the log folder.
-        DebugLogFile = IO.Path.Combine(LogDir, "Debugrun_" & Date.Now.Year.ToString & Date.Now.Month.ToString & _
-       Date.Now.Day.ToString & Date.Now.Hour.ToString & Date.Now.Minute.ToString & Date.Now.Second.ToString & ".log")
+        DebugLogFile = IO.Path.Combine(LogDir, "Debugrun_" & Date.Now.ToString("yyyyMMddHHmmss") & ".log")
 
         ' Any stored value other than "Human Opponent", including an empty one, starts the game
         ' against the computer.
@@ -108,9 +107,9 @@ Partial Public Class BackGammon
 
             If dlgTest.ShowDialog() <> Windows.Forms.DialogResult.Cancel Then
                 If dlgTest.FileName <> "" Then
-                    Dim stream As IO.FileStream
-                    stream = New IO.FileStream(dlgTest.FileName, IO.FileMode.Create, IO.FileAccess.Write)
+                    Dim stream As IO.FileStream = Nothing
                     Try
+                        stream = New IO.FileStream(dlgTest.FileName, IO.FileMode.Create, IO.FileAccess.Write)
                         Dim sw As IO.StreamWriter
                         sw = New IO.StreamWriter(stream)
                         sw.WriteLine("Backgammon Game Log")
@@ -125,6 +124,14 @@ Partial Public Class BackGammon
                         sw.Flush()
                         stream.Close()
                     Catch ex As Exception
+                        ' A write that failed part way leaves the file open; closing it tries that
+                        ' write once more, which may fail the same way.
+                        If stream IsNot Nothing Then
+                            Try
+                                stream.Close()
+                            Catch
+                            End Try
+                        End If
                         MsgBox("Can't create or write the file", MsgBoxStyle.Exclamation)
                         Exit Sub
                     End Try

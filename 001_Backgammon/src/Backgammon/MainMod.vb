@@ -3052,6 +3052,8 @@ Post_checklocatie:
                 End With
                 Restoregame.lv.Items.Add(Item)
             End While
+            reader.Close()
+            cmd.Dispose()
             If Restoregame.lv.Items.Count >= 1 Then
                 Dim MyItem As New ListViewItem
                 Restoregame.lv.Items(0).Selected = True
@@ -3111,6 +3113,8 @@ Post_checklocatie:
                 End With
                 EditSaveGames.lv.Items.Add(Item)
             End While
+            reader.Close()
+            cmd.Dispose()
         Catch ex As Exception
             MsgBox("[VulEdit_lv] error: " & ex.Message)
         Finally

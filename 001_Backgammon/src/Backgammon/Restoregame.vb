@@ -100,6 +100,7 @@ Public Class Restoregame
         query = "select * from SaveGames where ID =" & CInt(txt_game_id.Text)
         SaveGameArray(0) = Get_SaveGames(query, found)
         If Not found Then
+            Cursor = Cursors.Default
             MsgBox("Could not retrieve Meta Game Data, restore not possible")
             Exit Sub
         End If
@@ -114,6 +115,7 @@ Public Class Restoregame
         found = Get_TurnStatus(query)
         ' Each later step runs only if the one before it succeeded.
         If Not found Then
+            Cursor = Cursors.Default
             MsgBox("Could not retrieve Player TurnStatus Information, restore not possible")
             Exit Sub
         End If
@@ -125,6 +127,7 @@ Public Class Restoregame
         query = "select * from Player where GME_ID =" & CInt(txt_game_id.Text)
         found = Get_player(query)
         If Not found Then
+            Cursor = Cursors.Default
             MsgBox("Could not retrieve Player Information, restore not possible")
             Exit Sub
         End If
@@ -136,6 +139,7 @@ Public Class Restoregame
         query = "select * from Points where GME_ID =" & CInt(txt_game_id.Text)
         found = Get_Points(query)
         If Not found Then
+            Cursor = Cursors.Default
             MsgBox("Could not retrieve Points Information, restore not possible")
             Exit Sub
         End If
@@ -147,12 +151,14 @@ Public Class Restoregame
         query = "select * from Checkers where GME_ID =" & CInt(txt_game_id.Text)
         found = Get_Checkers(query)
         If Not found Then
+            Cursor = Cursors.Default
             MsgBox("Could not retrieve Checker Information, restore not possible")
             Exit Sub
         End If
         ' The stored checker rows are placed on the board only after they all load.
         found = RestoreCheckers()
         If Not found Then
+            Cursor = Cursors.Default
             MsgBox("Could not retrieve Checker Information, restore not possible")
             Exit Sub
         End If

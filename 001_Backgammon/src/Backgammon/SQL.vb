@@ -66,7 +66,7 @@ Module SQL
 
         Catch ex As Exception
             MsgBox("[MVE_SEQ1_NEXTVAL] error: " & ex.Message, MsgBoxStyle.Exclamation, "Backgammon says:")
-            MVE_SEQ1_NEXTVAL = -1
+            Nextval = -1
         End Try
 
         Return Nextval
@@ -130,7 +130,7 @@ Module SQL
 
         Catch ex As Exception
             MsgBox("[GME_SEQ1_NEXTVAL] error: " & ex.Message, MsgBoxStyle.Exclamation, "Backgammon says:")
-            GME_SEQ1_NEXTVAL = -1
+            NextVal = -1
         End Try
 
         Return NextVal
@@ -1090,7 +1090,7 @@ Module SQL
 
     End Function
 
-    Public Function Get_String(ByVal MySQL As String) As Integer
+    Public Function Get_String(ByVal MySQL As String) As String
 
         Dim Str As String
         Try
@@ -1115,6 +1115,7 @@ Module SQL
                 Str = ""
             End If
 
+            MySQLDataReader.Close()
             SQLCmd.Dispose()
 
         Catch ex As Exception
@@ -1232,6 +1233,9 @@ Module SQL
             ExecuteSQLCmd.ExecuteNonQuery()
 
             ExecuteSQLCmd.Dispose()
+            ' Closing ends the foreign key setting, so a save tried again can write its log rows
+            ' before their Savegames row.
+            Connect.Close()
 
 
         Catch ex As Exception

@@ -56,6 +56,8 @@ Public Class Savegame
                 Me.Cursor = Cursors.Default
                 MsgBox("Could not save Meta Game Data")
                 Meld("Cannot continue save without correctly Stored Meta Game data.")
+                btn_cancel.Enabled = True
+                btn_exit.Enabled = True
                 Exit Sub
             End If
             ' A failure in steps 2 to 5 does not stop the remaining steps; it only sets HasFailure
@@ -103,7 +105,8 @@ Public Class Savegame
             Else
                 Meld("Game succesfully saved with ID " & txt_game_id.Text & ". Press Exit to return to the game.")
             End If
-            btn_save.Enabled = False
+            ' A rolled-back save removed all it wrote, so it may be tried again.
+            btn_save.Enabled = HasFailure
             btn_exit.Enabled = True
             Me.Cursor = Cursors.Default
         End If

@@ -26,6 +26,7 @@ Public Class GameTests
                                                               Ui.Click(s.btn_exit)
                                                           End Sub))
                    Board.ToolStripMenuItem2.PerformClick()
+                   Assert.Equal("one move", Get_String("select DESCRIPTION from SaveGames where ID=" & id))
                    NewGame()
                    Assert.NotEqual(saved, Positions())
                    Ui.Answers.Enqueue(DialogResult.Yes)

@@ -142,21 +142,28 @@ Public Class RuleTests
         Ui.Run(Sub()
                    StartRunning()
                    ExecuteSQL("create trigger refuse before insert on Checkers begin select raise(abort, 'refused'); end")
-                   Dim status = ""
+                   Dim status = "", retry = False, id = ""
                    Try
                        Ui.Answers.Enqueue(New Action(Of Form)(Sub(f)
                                                                   Dim s = CType(f, Savegame)
                                                                   s.txt_description.Text = "refused"
                                                                   Ui.Click(s.btn_save)
                                                                   status = s.lbl_status.Items("status").Text
+                                                                  retry = s.btn_save.Enabled
+                                                                  ' tried again once the table takes rows
+                                                                  ExecuteSQL("drop trigger refuse")
+                                                                  Ui.Click(s.btn_save)
+                                                                  id = s.txt_game_id.Text
                                                                   Ui.Click(s.btn_exit)
                                                               End Sub))
                        Board.ToolStripMenuItem2.PerformClick()
                    Finally
-                       ExecuteSQL("drop trigger refuse")
+                       ExecuteSQL("drop trigger if exists refuse")
                    End Try
                    Assert.Contains("Could not save Checker Information", Ui.Shown)
                    Assert.DoesNotContain("succesfully saved", status)
+                   Assert.True(retry)
+                   Assert.NotEqual(0, Get_Aantal("select count(*) from Logrecord where GME_ID=" & id))
                End Sub)
     End Sub
 End Class

@@ -128,6 +128,13 @@ Public Class TurnTests
                    Board.ToolStripMenuItem1.PerformClick()
                    Assert.Equal("Game Log saved.", Ui.Shown.Last())
                    Assert.Contains("Red plays first, game on", IO.File.ReadAllText(log))
+                   ' a file that cannot be created is reported, not thrown
+                   Ui.Answers.Enqueue(New Action(Of Form)(Sub(f)
+                                                              Ui.All(f).OfType(Of ComboBox).First(Function(c) c.Text.StartsWith("Backgammon_gamelog_")).Text = "/proc/gamelog.txt"
+                                                              Ui.Click(Ui.All(f).OfType(Of Button).First(Function(b) b.Text = "Save"))
+                                                          End Sub))
+                   Board.ToolStripMenuItem1.PerformClick()
+                   Assert.Equal("Can't create or write the file", Ui.Shown.Last())
                    Ui.Click(Board.btn_clear)
                    Assert.Empty(Board.lst_history.Items)
                End Sub)
