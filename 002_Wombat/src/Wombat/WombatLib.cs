@@ -72,11 +72,13 @@ namespace Wombat
 
         /// <summary>
         /// This is async void, so exceptions cannot reach the caller. Every failure path must end
-        /// in a FinishAndFallback call, or the receiver is never answered.
+        /// in a FinishAndFallback call, or the receiver is never answered. A receiver that has been
+        /// answered is not answered again when it throws.
         /// </summary>
         private static async void DoRequestAd(Action<AdData> dataReceiver, WombatAdType type)
         {
             AdData data = new AdData(dataReceiver);
+            bool answered = false;
 
             try
             {
@@ -139,6 +141,7 @@ namespace Wombat
                         }
 
                         // finish ad request
+                        answered = true;
                         if (error != null)
                         {
                             data.FinishAndFallback(error);
@@ -164,11 +167,17 @@ namespace Wombat
             }
             catch (WebException e)
             {
-                data.FinishAndFallback("WebException while requesting ad, check internet connection");
+                if (!answered)
+                {
+                    data.FinishAndFallback("WebException while requesting ad, check internet connection");
+                }
             }
             catch (Exception e)
             {
-                data.FinishAndFallback("Exception while requesting ad");
+                if (!answered)
+                {
+                    data.FinishAndFallback("Exception while requesting ad");
+                }
             }
         }
 

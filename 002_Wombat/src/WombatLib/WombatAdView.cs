@@ -33,6 +33,7 @@ namespace WombatLib
 		private AdLayout amazonAdView;
 		private AmazonAdListener adListener;
 		private ScreenReciever screenRec;
+		private System.Threading.Timer transitionTimer;
 
 		public WombatAdView(Activity parentActivity)
 			: base(parentActivity)
@@ -61,6 +62,7 @@ namespace WombatLib
 			if (visibility == ViewStates.Visible)
 			{
 				StartAdRequests();
+				RegisterScreenStateBroadcastReceiver();
 			}
 			//Clear out the view
 			else if (visibility == ViewStates.Gone)
@@ -158,10 +160,10 @@ namespace WombatLib
 				if (e.Action == MotionEventActions.Down)
 				{
 					HttpWebRequest request = WebRequest.Create(adData.ClickUrl) as HttpWebRequest;
-					request.GetResponseAsync();
+					request.GetResponseAsync().ContinueWith(t => { if (t.IsFaulted) _ = t.Exception; else t.Result.Dispose(); });
 					
 					// The store listing is opened on touch down, so a single tap opens it; the
-					// click request's response is not awaited.
+					// click request's response is not awaited, only disposed when it arrives.
 					Intent intent = new Intent(Intent.ActionView, Android.Net.Uri.Parse("market://details?id=" + adData.MarketId));
 					intent.AddFlags(ActivityFlags.NewTask);
 					
@@ -187,7 +189,8 @@ namespace WombatLib
 				}
 				else if (data.ResponseType == ResponseType.StandardWPBanner)
 				{
-					showWombat();
+					// A failed download or decode shows nothing, so the banner no longer counts as showing.
+					showWombat().ContinueWith(t => showingWombat = false, System.Threading.Tasks.TaskContinuationOptions.OnlyOnFaulted);
 				}
 				else if (data.ResponseType == ResponseType.FallbackToStandardWPBanner)
 				{
@@ -209,6 +212,12 @@ namespace WombatLib
 				{
 					((Activity)this.Context).RunOnUiThread(() =>
 					{
+						// Gone may have released the view after this was queued
+						if (amazonAdView == null)
+						{
+							return;
+						}
+
 						//Don't set the visibility if we don't have to
 						if (amazonAdView.Visibility != ViewStates.Visible)
 						{
@@ -239,6 +248,12 @@ namespace WombatLib
 						ViewGroup.LayoutParams.MatchParent);
 					((Activity)this.Context).RunOnUiThread(() =>
 					{
+						// Gone may have released the view after this was queued
+						if (amazonAdView == null)
+						{
+							return;
+						}
+
 						// Add the ad Layout View to the view Hierarchy
 						AddView(amazonAdView, layoutParams);
 						amazonAdView.LoadAd();
@@ -314,7 +329,8 @@ namespace WombatLib
 
 							// The fade starts 15 seconds after the image is set, which is about
 							// halfway through the 32 second refresh.
-							new System.Threading.Timer((a) =>
+							transitionTimer?.Dispose();
+							transitionTimer = new System.Threading.Timer((a) =>
 							{
 								((Activity)this.Context).RunOnUiThread(() =>
 								{
@@ -379,7 +395,7 @@ namespace WombatLib
 		{
 			// DidInit is static, so only the first view that has a key initializes the library for
 			// the whole process.
-			if (!DidInit && WombatAppKey != "")
+			if (!DidInit && !string.IsNullOrEmpty(WombatAppKey))
 			{
 				DidInit = true;
 				Wombat.WombatLib.Initialize(WombatAppKey, null);
@@ -425,7 +441,7 @@ namespace WombatLib
 			{
 				if (!view.showingWombat)
 				{
-					view.showWombat();
+					view.showWombat().ContinueWith(t => view.showingWombat = false, System.Threading.Tasks.TaskContinuationOptions.OnlyOnFaulted);
 				}
 			}
 		}

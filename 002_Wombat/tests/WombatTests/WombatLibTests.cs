@@ -111,6 +111,20 @@ namespace WombatTests
         }
 
         [Fact]
+        public async Task C_AReceiverThatThrowsOnItsAdIsNotAnsweredAgainWithAFallback()
+        {
+            StartSession(Key);
+            var answers = new System.Collections.Concurrent.ConcurrentQueue<ResponseType>();
+
+            Wombat.WombatLib.RequestAd(ad => { answers.Enqueue(ad.ResponseType); throw new InvalidOperationException(); },
+                WombatAdType.Win8LargeFlag210x280);
+            Wait.Until(() => !answers.IsEmpty);
+            await Task.Delay(500);
+
+            Assert.Equal(new[] { ResponseType.StandardWPBanner }, answers);
+        }
+
+        [Fact]
         public void C_TouchOnTheBannerReportsTheClickAndOpensTheStore()
         {
             StartSession(Key);
