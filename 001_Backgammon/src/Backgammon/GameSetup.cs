@@ -202,11 +202,11 @@ namespace Backgammon
                         return GameButtonState.NonClickableInvisible;
                     return GameButtonState.ClickableInvisible;
                 }
-                // The Crawford toggle is only usable while the doubling cube is on. Both toggles
-                // are invisible hit areas; their images are drawn in Draw.
+                // The Crawford toggle is only usable while the doubling cube is on in a match of
+                // more than one point. Both toggles are invisible hit areas; their images are drawn in Draw.
                 if(button == CRAWFORD_RULE_BUTTON)
                 {
-                    if (AppSettingsManager.AppSettings.DoublingCube)
+                    if (AppSettingsManager.AppSettings.DoublingCube && AppSettingsManager.AppSettings.ScoreToPlayTo > 1)
                         return GameButtonState.ClickableInvisible;
                     return GameButtonState.NonClickableInvisible;
                 }

@@ -408,6 +408,9 @@ namespace Backgammon2
             double[] input = boardToVector(state, 0);
             double[] output = net.getValue(input);
             backprop(input, output, expected);
+            // the next game starts with no traces of this one
+            Array.Clear(Ew, 0, Ew.Length);
+            Array.Clear(Ev, 0, Ev.Length);
         }
     }
 }

@@ -53,8 +53,8 @@ namespace Salad
     	{
     	}
         /// <summary>
-        /// Only touches that press inside rect start a scroll; isVertical picks which scroll bar
-        /// layout gets drawn.
+        /// Only touches that press inside rect start a scroll; isVertical picks the drag direction
+        /// and which scroll bar layout gets drawn.
         /// </summary>
         protected void RegisterScrollRect(Rectangle rect, bool isVertical)
         {
@@ -106,9 +106,9 @@ namespace Salad
                         {
                             if (isScrolling && Location.Id == scrollTouchId)
                             {
-                               // The delta is always taken from Y, even for horizontal panels.
-                               // Dragging up gives a positive delta, which scrolls forward.
-                               float delta = scrollLastTouchPos.Y -Location.Position.Y;
+                               // The delta is taken from Y for vertical panels and from X for
+                               // horizontal ones. Dragging up or left gives a positive delta, which scrolls forward.
+                               float delta = isVerticalScroll ? scrollLastTouchPos.Y - Location.Position.Y : scrollLastTouchPos.X - Location.Position.X;
                                // Instantaneous speed in pixels per second, blended in. With a 10
                                // px move in 1/60 s, the speed is 600, and scrollVel moves halfway
                                // toward it.

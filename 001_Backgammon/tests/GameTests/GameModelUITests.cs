@@ -376,8 +376,10 @@ namespace GameTests
             }
         }
 
-        [Fact]
-        public void GammonScoresTwiceTheCube()
+        [Theory]
+        [InlineData(13)]
+        [InlineData(3)]
+        public void GammonScoresTwiceTheCube(int loserPoint)
         {
             BoardGame game = NewMatch(players: 2, points: 5, cube: true);
             GameModelUI model = game.Model;
@@ -387,7 +389,8 @@ namespace GameTests
             Array.Clear(state.Checkers2);
             state.Checkers1[GameState.OFF_FIELD_ID] = 14;
             state.Checkers1[1] = 1;
-            state.Checkers2[13] = 15;
+            // the loser has borne off none, also with all its checkers home
+            state.Checkers2[loserPoint] = 15;
             state.DiceHops.AddRange(new[] { 3, 5 });
             model.gameState = state;
             model.CurrentDices = new List<int> { 3, 5 };

@@ -236,10 +236,10 @@ namespace Backgammon.Controls
             if (childNumber > 6)
             {
                 calculatedRect.X = (panelSize.Width - elementSize.Width) / 2;
-		// With more than six children, index 0 lands at Y = 5*height/6 and the last index at Y =
-		// 0. For 300 high with 11 children the step is 5*300/(10*6) = 25. A single child never
+		// With more than six children, index 0 lands at Y = 0 and the last index at Y =
+		// 5*height/6. For 300 high with 11 children the step is 5*300/(10*6) = 25. A single child never
 		// reaches this branch, so the divisor is never zero.
-		calculatedRect.Y=5*panelHeight*(childNumber-index-1)/((childNumber-1)*6);
+		calculatedRect.Y=5*panelHeight*index/((childNumber-1)*6);
             }
             // if the number of children is 6 or less, the alignement is calculated using the panel
             // height divided by 6
@@ -270,8 +270,7 @@ namespace Backgammon.Controls
             if (childNumber > 6)
             {
                 calculatedRect.X = (panelSize.Width - elementSize.Width) / 2;
-		// This uses the same formula as CalculateRect, so with more than six children both
-		// alignments produce the same positions.
+		// Index 0 lands at Y = 5*height/6 and the last index at Y = 0, the reverse of CalculateRect.
 		calculatedRect.Y=5*panelHeight*(childNumber-index-1)/((childNumber-1)*6);
             }
             // if the number of children is 6 or less, the alignement is calculated using the panel

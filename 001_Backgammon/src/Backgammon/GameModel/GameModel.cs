@@ -408,6 +408,19 @@ namespace Backgammon.GameModel
                 }
             }
 
+            /* For tutorial. Reroll until the dice differ */
+            if (TutorialMode)
+            {
+                // The tutorial rerolls doubles before the statistics are recorded, so the totals
+                // count only the roll that is played.
+                while (gameState.DiceHops[0] == gameState.DiceHops[1])
+                {
+                    gameState.DiceHops.Clear();
+                    gameState.DiceHops.Add(rand.Next(6) + 1);
+                    gameState.DiceHops.Add(rand.Next(6) + 1);
+                }
+            }
+
             if (gameState.CurrentPlayer == 1)
 			{
 				// Statistics count the two base dice here, and doubles add two more dice below.
@@ -418,19 +431,6 @@ namespace Backgammon.GameModel
 			{
 				GameScore.CurrentRoundStats.SecondPlayerTotalDice += gameState.DiceHops [0] + gameState.DiceHops [1];
 			}
-
-            /* For tutorial. Reroll until the dice differ */
-            if (TutorialMode)
-            {
-                // The tutorial rerolls doubles after the statistics are recorded, so the totals
-                // can reflect a roll that was discarded.
-                while (gameState.DiceHops[0] == gameState.DiceHops[1])
-                {
-                    gameState.DiceHops.Clear();
-                    gameState.DiceHops.Add(rand.Next(6) + 1);
-                    gameState.DiceHops.Add(rand.Next(6) + 1);
-                }
-            }
 
             // A double is played as four moves of the same value.
             if (gameState.DiceHops[0] == gameState.DiceHops[1]) 

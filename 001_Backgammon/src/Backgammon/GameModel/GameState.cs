@@ -337,11 +337,10 @@ namespace Backgammon.GameModel
         public bool IsGammon()
         {
             //winner bore off all their checkers
-            //loser not past point 6 yet
+            //loser has borne off none yet
             int winner = GetWinner();
-            // Gammon: the loser has borne off nothing and still has a checker above their home
-            // board (point 7 or higher, bar included).
-            return (GetPoint(3 - winner, OFF_FIELD_ID) == 0 && GetMaxPoint(3 - winner) > 6);
+            // Gammon: the loser has borne off nothing, wherever their checkers stand.
+            return (GetPoint(3 - winner, OFF_FIELD_ID) == 0);
         }
 
         public bool IsBackgammon()

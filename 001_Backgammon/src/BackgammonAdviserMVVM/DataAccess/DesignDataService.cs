@@ -129,14 +129,14 @@ namespace BackgammonAdviserMVVM.DataAccess
 
 			// Next(36) returns 0 to 35, so adding 1 always hits an existing key of dices.
 			int nr = new Random(DateTime.Now.Millisecond).Next(36) + 1;
-			// RemainingMoves is the shared collection stored in dices, not a copy, so changing it
-			// changes that entry for later turns.
+			// RemainingMoves and OriginalMoves are copies of the entry in dices, so playing the
+			// turn leaves that entry whole for later turns.
 			startTurnState = new TurnState()
 					{
 						PlayerState = ps,
 						OpponentState = os,
-						RemainingMoves = dices[nr],
-						OriginalMoves =new ObservableCollection<int> {1,6},
+						RemainingMoves = new ObservableCollection<int>(dices[nr]),
+						OriginalMoves =new ObservableCollection<int>(dices[nr]),
 						TurnNR = 1
 					};
 
