@@ -77,7 +77,7 @@ namespace Backgammon.View
 			if (to.ItemsSource.CountValues(1) == 1)
 			{
 				to.ItemsSource.RemoveAt(0);
-				((lstTarget27 as FrameworkElement).DataContext as PointInfo).ItemsSource.Add(1);
+				(lstTarget27.DataContext as PointInfo).ItemsSource.Add(1);
 			}
 
 
