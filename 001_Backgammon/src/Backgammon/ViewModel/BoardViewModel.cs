@@ -14,7 +14,7 @@ namespace Backgammon.ViewModel
     /// </summary>
     public class BoardViewModel : ViewModelBase
     {
-        private readonly IDataServicecs _dataService;
+        private readonly IDataService _dataService;
         private readonly int _userID;
         private int _gameID;
         private TurnState _turnState;

@@ -6,7 +6,7 @@ using System.Windows.Threading;
 
 namespace BackgammonAdviserMVVM.DataAccess
 {
-	public class DesignDataService : IDataServicecs
+	public class DesignDataService : IDataService
 	{
 		 private readonly Dictionary<int, ObservableCollection<int>> dices = new Dictionary<int, ObservableCollection<int>>();
 		 
@@ -50,13 +50,13 @@ namespace BackgammonAdviserMVVM.DataAccess
 			dt.Stop();
 		}
 
-		#region IDataServicecs Members
+		#region IDataService Members
 
 		/// <summary>
 		/// The new game is reported synchronously through the board callback; the callback argument
 		/// is not called.
 		/// </summary>
-		void IDataServicecs.CreateGame(int userID, Action<BackgammonOperationResult> callback)
+		void IDataService.CreateGame(int userID, Action<BackgammonOperationResult> callback)
 		{
 			string state = "0000000000000500030000000005000000000000000000000200";
 
@@ -94,17 +94,17 @@ namespace BackgammonAdviserMVVM.DataAccess
 
 		}
 
-		void IDataServicecs.AbordGame(int userID, int gameID)
+		void IDataService.AbordGame(int userID, int gameID)
 		{
 			
 		}
 
-		void IDataServicecs.JoinGame(int userID, int gameID, Action<BackgammonOperationResult> callback)
+		void IDataService.JoinGame(int userID, int gameID, Action<BackgammonOperationResult> callback)
 		{
 			
 		}
 
-		void IDataServicecs.ChangeTurn(int GameID, TurnState ts)
+		void IDataService.ChangeTurn(int GameID, TurnState ts)
 		{
 
 			string state = "0000000000000500030000000005000000000000000000000200";
@@ -144,7 +144,7 @@ namespace BackgammonAdviserMVVM.DataAccess
 
 		}
 
-		void IDataServicecs.UpdateGame(int gameID, TurnState state)
+		void IDataService.UpdateGame(int gameID, TurnState state)
 		{
 			
 		}

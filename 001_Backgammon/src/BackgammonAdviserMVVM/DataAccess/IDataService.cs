@@ -9,7 +9,7 @@ namespace BackgammonAdviserMVVM.DataAccess
     /// <summary>
     /// Game operations. Only create and join report a result, through the callback they are given.
     /// </summary>
-    public interface IDataServicecs
+    public interface IDataService
     {
 	// Method that starts a new game
 	void CreateGame(int userID ,Action<BackgammonOperationResult> callback);
