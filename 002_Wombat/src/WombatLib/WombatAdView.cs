@@ -337,7 +337,7 @@ namespace WombatLib
 									//Tell Android to start the transition.
 									anim.StartTransition(1000);
 								});
-							}, null, 15000, -1);
+							}, null, 15000, Timeout.Infinite);
 						});
 					}
 				}
