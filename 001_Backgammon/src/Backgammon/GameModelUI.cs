@@ -622,7 +622,7 @@ namespace Backgammon
         /// </summary>
         private static int ToBoardPoint(int player, int field)
         {
-            if (player == 2 && field >= 1 && field <= 24)
+            if (player == 2 && field >= 1 && field <= GameState.NUM_FIELDS)
                 return GameState.BAR_FIELD_ID - field;
             return field;
         }
@@ -660,7 +660,7 @@ namespace Backgammon
                 return GameState.OFF_FIELD_ID;
             if (pos.Y < 30 || pos.Y > 930)
                 return -1;
-            for (int point = 1; point <= 24; point++)
+            for (int point = 1; point <= GameState.NUM_FIELDS; point++)
             {
                 // the bottom row reaches up to the middle of the board, the top row down to it
                 Vector2 edge = GetCheckerPosition(point, 0);
@@ -882,7 +882,7 @@ namespace Backgammon
             {
                 // the points the opponent holds with two or more checkers
                 Texture2D target = AssetHelper.GetTexture("gamemodel/selected1");
-                for (int field = 1; field <= 24; field++)
+                for (int field = 1; field <= GameState.NUM_FIELDS; field++)
                 {
                     if (gameState.GetOpponentPoint(field) > 1)
                         DrawScaled(target, GetFieldPosition(gameState.CurrentPlayer, field, 0), null, CHECKER_SIZE + 10, Color.White);

@@ -133,7 +133,7 @@ namespace Backgammon2
         public int getMaxPoint(GameState state, int player)
         {
             int maxPoint = -1;
-            for (int point = 0; point <= 25; point++)
+            for (int point = GameState.OFF_FIELD_ID; point <= GameState.BAR_FIELD_ID; point++)
             {
                 if (state.GetPoint(player, point) > 0)
                     maxPoint = point;
@@ -148,7 +148,7 @@ namespace Backgammon2
         public double[] boardToVector(GameState state, int nextToPlay)
         {
             // 8 inputs per point: 4 for the first player, 4 for the second
-            for (int point = 0; point < 24; point++)
+            for (int point = 0; point < GameState.NUM_FIELDS; point++)
             {
                 for (int player = 1; player <= 2; player++)
                 {
@@ -166,10 +166,10 @@ namespace Backgammon2
 
             // Point 25 is read as the bar and point 0 as borne off. Dividing by 15 maps a full
             // bear-off to 1.0.
-            currentBoardVector[192] = state.GetPoint(1, 25) / 2.0;
-            currentBoardVector[193] = state.GetPoint(2, 25) / 2.0;
-            currentBoardVector[194] = state.GetPoint(1, 0) / 15.0;
-            currentBoardVector[195] = state.GetPoint(2, 0) / 15.0;
+            currentBoardVector[192] = state.GetPoint(1, GameState.BAR_FIELD_ID) / 2.0;
+            currentBoardVector[193] = state.GetPoint(2, GameState.BAR_FIELD_ID) / 2.0;
+            currentBoardVector[194] = state.GetPoint(1, GameState.OFF_FIELD_ID) / 15.0;
+            currentBoardVector[195] = state.GetPoint(2, GameState.OFF_FIELD_ID) / 15.0;
             // Pip counts are scaled by 167, the count at the start of a game, so that position
             // reads about 1.0.
             currentBoardVector[196] = state.CalcPip(1) / 167.0;
@@ -353,7 +353,7 @@ namespace Backgammon2
             foreach (GameState resultState in chains.Keys)
             {
                 // A finished position is encoded with no side to move.
-                double[] output = net.getValue(boardToVector(resultState, resultState.GetWinner() != 0 ? 0 : 3 - PlayerIndex));
+                double[] output = net.getValue(boardToVector(resultState, resultState.GetWinner() != WinStates.NotYet ? 0 : 3 - PlayerIndex));
                 if (output[3 - PlayerIndex - 1] > maxChance)
                     maxChance = output[3 - PlayerIndex - 1];
             }
@@ -374,7 +374,7 @@ namespace Backgammon2
 
             foreach (GameState resultState in chains.Keys)
             {
-                double[] output = net.getValue(boardToVector(resultState, resultState.GetWinner() != 0 ? 0 : 3 - PlayerIndex));
+                double[] output = net.getValue(boardToVector(resultState, resultState.GetWinner() != WinStates.NotYet ? 0 : 3 - PlayerIndex));
                 double utility = computeUtility(output);
                 if (utility > bestUtility)
                 {

@@ -262,7 +262,7 @@ namespace Backgammon.GameModel
 		public bool doAnimateMove()
 		{
             int winner = gameState.GetWinner();
-			if (winner != 0) 
+			if (winner != WinStates.NotYet) 
 			{
 				if (gameState.IsBackgammon ())
 				{
@@ -612,7 +612,7 @@ namespace Backgammon.GameModel
 		public void CalcRoundState()
 		{
 			int winner = gameState.GetWinner ();
-			if (winner != 0)
+			if (winner != WinStates.NotYet)
 			{
 				int winScore = 1;
 

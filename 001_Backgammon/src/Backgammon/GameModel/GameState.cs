@@ -236,7 +236,7 @@ namespace Backgammon.GameModel
         internal bool IsMoveValid(Move tempMove, bool checkFromField = true)
         {
             // Basic move checking
-            if (tempMove.To > 24)
+            if (tempMove.To > NUM_FIELDS)
             {
                 return false;
             }
@@ -350,7 +350,7 @@ namespace Backgammon.GameModel
             int winner = GetWinner();
             // Backgammon also needs a loser checker on point 19 or higher, meaning the winner's
             // home board or the bar.
-            return (GetPoint(3 - winner, OFF_FIELD_ID) == 0 && GetMaxPoint(3 - winner) >= 19);
+            return (GetPoint(3 - winner, OFF_FIELD_ID) == 0 && GetMaxPoint(3 - winner) >= END_BASE_ID);
         }
 
         /// <summary>

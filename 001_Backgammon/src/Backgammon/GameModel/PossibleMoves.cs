@@ -38,11 +38,11 @@ namespace Backgammon.GameModel
 
             // Point 25 holds this player's pieces that were hit. While any are there, only
             // entering moves are offered and no other piece may move.
-            if (state.GetPoint(state.CurrentPlayer, 25) > 0) {
+            if (state.GetPoint(state.CurrentPlayer, GameState.BAR_FIELD_ID) > 0) {
                 foreach (int hop in state.DiceHops) {
                     // Entering with a hop of h lands on 25 - h, so a 1 enters on 24 and a 6 enters
                     // on 19.
-                    Move move = new Move(state.CurrentPlayer, 25, 24 - hop + 1, hop);
+                    Move move = new Move(state.CurrentPlayer, GameState.BAR_FIELD_ID, 24 - hop + 1, hop);
                     if (state.IsMoveValid(move, true)) {
                         moves.Add(move);
                     }
@@ -50,7 +50,7 @@ namespace Backgammon.GameModel
                 return moves;
             }
 
-            for (int fromPoint = 1; fromPoint <= 24; fromPoint++) {
+            for (int fromPoint = 1; fromPoint <= GameState.NUM_FIELDS; fromPoint++) {
                 if (state.GetPoint(state.CurrentPlayer, fromPoint) > 0) {
                     foreach (int hop in state.DiceHops) {
                         // A target below 1 is clamped to 0, which is the bear-off target. For
@@ -128,7 +128,7 @@ namespace Backgammon.GameModel
                     // the bar, and only while the piece has not yet borne off (To > 0). The
                     // follow-up test validates the next step from fieldId - hop, which is where
                     // the first step lands.
-                    if (state.GetCurrentPlayerPoint(25) < 2 && state.IsMoveValid(GenerateMove(fieldId - state.DiceHops [0], state.DiceHops [0], state, state.DiceHops [0]), false) &&
+                    if (state.GetCurrentPlayerPoint(GameState.BAR_FIELD_ID) < 2 && state.IsMoveValid(GenerateMove(fieldId - state.DiceHops [0], state.DiceHops [0], state, state.DiceHops [0]), false) &&
                         state.DiceHops.Count >= 2 && currentMove.Last().To > 0) {
                         currentMove = new List<Move>(currentMove);
                         currentMove.Add(GenerateMove(currentMove [0].To, state.DiceHops [1], state));
@@ -157,7 +157,7 @@ namespace Backgammon.GameModel
 
                     // With two different dice, each die order is tried. This branch plays
                     // DiceHops[0] first, then DiceHops[1].
-                    if (state.GetCurrentPlayerPoint(25) < 2 && state.DiceHops.Count > 1 &&
+                    if (state.GetCurrentPlayerPoint(GameState.BAR_FIELD_ID) < 2 && state.DiceHops.Count > 1 &&
                         state.IsMoveValid(GenerateMove(fieldId - state.DiceHops [0], state.DiceHops [1], state, state.DiceHops [1]), false) && currentMove.Last().To > 0) {
                         currentMove = new List<Move>(currentMove);
                         currentMove.Add(GenerateMove(currentMove [0].To, state.DiceHops [1], state));
@@ -171,7 +171,7 @@ namespace Backgammon.GameModel
                     currentMove.Add(GenerateMove(fieldId, state.DiceHops [1], state));
                     allPossibleMoves.Add(currentMove);
 
-                    if (state.GetCurrentPlayerPoint(25) < 2 && state.DiceHops.Count > 1 &&
+                    if (state.GetCurrentPlayerPoint(GameState.BAR_FIELD_ID) < 2 && state.DiceHops.Count > 1 &&
                         state.IsMoveValid(GenerateMove(fieldId - state.DiceHops [1], state.DiceHops [0], state, state.DiceHops [0]), false)  && currentMove.Last().To > 0) {
                         currentMove = new List<Move>(currentMove);
                         currentMove.Add(GenerateMove(currentMove [0].To, state.DiceHops [0], state));
