@@ -44,8 +44,8 @@ namespace Backgammon.Screens
 		
 		internal override void OnBackButton ()
 		{
-			// Index 0 is No, so Back cancels without clearing anything.
-			ButtonSelected (0);
+			// Back is No: it cancels without clearing anything.
+			ButtonSelected (NO_BUTTON);
 		}
 
 		protected override void OnVisibleChanged (object sender, EventArgs args)

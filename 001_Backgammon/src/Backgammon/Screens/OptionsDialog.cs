@@ -110,8 +110,8 @@ namespace Backgammon.Screens
 		
 		internal override void OnBackButton ()
 		{
-			// Index 0 is the close button, so Back closes the dialog.
-			ButtonSelected (0);
+			// Back is the close button: it closes the dialog.
+			ButtonSelected (CLOSE_BUTTON);
 		}
 		
 		protected override GameButtonState GetButtonState (int button)
@@ -188,13 +188,11 @@ namespace Backgammon.Screens
 			{
 				if(AppSettingsManager.AppSettings.FirstPlayerChecker == i)
 				{
-					// The 5 and 9 are the first checker button indexes of each player and must
-					// move with those constants.
-					batch.DrawAssetCentered(AssetHelper.GetTexture("gamemodel/selected0"), this.DrawMode.Buttons[5 + i].Center, Color.White); 
+					batch.DrawAssetCentered(AssetHelper.GetTexture("gamemodel/selected0"), this.DrawMode.Buttons[PLAYER_ONE_FIRST_CHECKER_BUTTON + i].Center, Color.White); 
 				}
 				if(AppSettingsManager.AppSettings.SecondPlayerChecker == i)
 				{
-					batch.DrawAssetCentered(AssetHelper.GetTexture("gamemodel/selected1"), this.DrawMode.Buttons[9 + i].Center, Color.White); 
+					batch.DrawAssetCentered(AssetHelper.GetTexture("gamemodel/selected1"), this.DrawMode.Buttons[PLAYER_TWO_FIRST_CHECKER_BUTTON + i].Center, Color.White); 
 				}
 			}
 			
