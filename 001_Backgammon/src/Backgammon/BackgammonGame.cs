@@ -78,12 +78,12 @@ namespace Backgammon
 
             // Saves when the board is showing or a game is still unfinished. It reopens on the
             // board only in the first case.
-            if (((GameComponent)gameModel).Enabled && gameModel.Visible || gameModel.GameInProgress)
+            if (gameModel.Enabled && gameModel.Visible || gameModel.GameInProgress)
             {
                 // About to leave the game screen, save game state
                 gameModel.SaveSettings(AppSettingsManager.AppSettings.CurrentGameData);
 
-                if (((GameComponent)gameModel).Enabled && gameModel.Visible)
+                if (gameModel.Enabled && gameModel.Visible)
                     AppSettingsManager.AppSettings.StartOnGameScreen = true;
             }
 

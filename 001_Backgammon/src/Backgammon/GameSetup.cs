@@ -539,7 +539,7 @@ namespace Backgammon
             // The avatar sheet holds six equal frames side by side; AvatarIndex1 picks the frame,
             // e.g. a 600 px wide sheet with index 2 uses the 100 px slice starting at x = 200. The
             // origin is the frame centre, so the avatar is centred 24 px above the button.
-            batch.Draw(avatars, DrawMode.Buttons[PLAYER_INFO_1].Center - new Vector2(0,24), new Rectangle?(new Rectangle(AppSettingsManager.AppSettings.AvatarIndex1 * (avatars.Width / 6), 0, avatars.Width / 6, avatars.Height)), Color.White, 0f, new Vector2((float)(avatars.Width / 6), (float)avatars.Height) / 2f, 1f, SpriteEffects.None, 1f);
+            batch.Draw(avatars, DrawMode.Buttons[PLAYER_INFO_1].Center - new Vector2(0,24), new Rectangle(AppSettingsManager.AppSettings.AvatarIndex1 * (avatars.Width / 6), 0, avatars.Width / 6, avatars.Height), Color.White, 0f, new Vector2(avatars.Width / 6, avatars.Height) / 2f, 1f, SpriteEffects.None, 1f);
             batch.DrawWrappedString(game.GetResourceString("TapToChange"), new Rectangle(505, 362, 200, 18), FontMode.Center, VerticalAlign.Center, BackgammonGame.TextColor, false,
 						AssetHelper.GetBMFont("fonts/calibric"));  
             // A null name is simply not drawn.
@@ -560,7 +560,7 @@ namespace Backgammon
             else
             {
 
-                batch.Draw(avatars, DrawMode.Buttons[PLAYER_INFO_2].Center - new Vector2(0, 24), new Rectangle?(new Rectangle(AppSettingsManager.AppSettings.AvatarIndex2 * (avatars.Width / 6), 0, avatars.Width / 6, avatars.Height)), Color.White, 0f, new Vector2((float)(avatars.Width / 6), (float)avatars.Height) / 2f, 1f, SpriteEffects.None, 1f);
+                batch.Draw(avatars, DrawMode.Buttons[PLAYER_INFO_2].Center - new Vector2(0, 24), new Rectangle(AppSettingsManager.AppSettings.AvatarIndex2 * (avatars.Width / 6), 0, avatars.Width / 6, avatars.Height), Color.White, 0f, new Vector2(avatars.Width / 6, avatars.Height) / 2f, 1f, SpriteEffects.None, 1f);
                 batch.DrawWrappedString(game.GetResourceString("TapToChange"), new Rectangle(890, 362, 200, 18), FontMode.Center, VerticalAlign.Center, BackgammonGame.TextColor, false,
                             AssetHelper.GetBMFont("fonts/calibric"));
                 if (AppSettingsManager.AppSettings.PlayerName2 != null)

@@ -168,8 +168,7 @@ namespace Backgammon
             /// </summary>
             public Android.Graphics.Drawables.Drawable GetDrawable(string source)
             {
-                Android.Graphics.Drawables.Drawable drawable = null;
-                return drawable;
+                return null;
             }
         }
     }

@@ -194,12 +194,12 @@ namespace Salad
             {
                 // Math.Max(1, ...) avoids division by zero when the content fits, which keeps the
                 // bar at the top.
-                game.Util.DrawRectangle(batch, new Rectangle(scrollerRect.X + scrollerRect.Width - 20, (int)((scrollerRect.Y  + SCROLL_BAR_WIDTH) + (float)(MathHelper.Clamp(scrollOffset, 0 , maxScrollOffset) / Math.Max(1, maxScrollOffset)) * (scrollerRect.Height - scrollBarDrawIndex - 20) + 0.5f), SCROLL_BAR_WIDTH, 
+                game.Util.DrawRectangle(batch, new Rectangle(scrollerRect.X + scrollerRect.Width - 20, (int)((scrollerRect.Y  + SCROLL_BAR_WIDTH) + MathHelper.Clamp(scrollOffset, 0 , maxScrollOffset) / Math.Max(1, maxScrollOffset) * (scrollerRect.Height - scrollBarDrawIndex - 20) + 0.5f), SCROLL_BAR_WIDTH, 
                     (int)(scrollBarDrawIndex + 0.5f)), color);   
             }
             else
             {
-                game.Util.DrawRectangle(batch, new Rectangle((int)((scrollerRect.X  + MIN_SCROLL_BAR_HEIGHT) + (float)(MathHelper.Clamp(scrollOffset, 0 , maxScrollOffset) / Math.Max(1, maxScrollOffset)) * (scrollerRect.Width - scrollBarDrawIndex -120) + 0.5f), scrollerRect.Y + scrollerRect.Height - 20,
+                game.Util.DrawRectangle(batch, new Rectangle((int)((scrollerRect.X  + MIN_SCROLL_BAR_HEIGHT) + MathHelper.Clamp(scrollOffset, 0 , maxScrollOffset) / Math.Max(1, maxScrollOffset) * (scrollerRect.Width - scrollBarDrawIndex -120) + 0.5f), scrollerRect.Y + scrollerRect.Height - 20,
                     (int)(scrollBarDrawIndex + 0.5f), SCROLL_BAR_WIDTH), color);
             }
                        

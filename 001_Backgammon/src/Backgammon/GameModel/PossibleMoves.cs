@@ -23,8 +23,7 @@ namespace Backgammon.GameModel
             /// </summary>
             public int GetHashCode(List<Move> obj)
             {
-                int hashFrom = (obj [0].From.ToString() + "-" + obj [obj.Count - 1].To.ToString()).GetHashCode();
-                return hashFrom;
+                return (obj [0].From.ToString() + "-" + obj [obj.Count - 1].To.ToString()).GetHashCode();
             }
         }
 
