@@ -63,14 +63,14 @@ namespace Backgammon
 
         public GameSetup(SaladGame game) : base(game) { }
 
-        Salad.DrawMode portraitDraw = new Salad.DrawMode(1600, 960);
+        Salad.DrawMode landscapeDraw = new Salad.DrawMode(1600, 960);
 
         public override void Initialize()
         {
             base.Initialize();
             // Buttons are given in index order, matching the constants above; inserting or
             // reordering one shifts every index after it.
-            InitializeDrawMode(portraitDraw, new GameButton(new Vector2(800, 885), "gamesetup/startbutton", null, game.GetResourceString("StartGame")),
+            InitializeDrawMode(landscapeDraw, new GameButton(new Vector2(800, 885), "gamesetup/startbutton", null, game.GetResourceString("StartGame")),
                 new GameButton(new Vector2(350, 180), "gamesetup/oneplayerbutton"),
                 new GameButton(new Vector2(350, 330), "gamesetup/twoplayerbutton"),
                 new GameButton(new Vector2(606, 266), "gamesetup/infochangebutton"), // 3

@@ -50,10 +50,9 @@ namespace Backgammon {
 		public StatsDialog statsDialog;
 		public InstructionsScreen instructionsDialog;
 		/// <summary>
-		/// The name says portrait, but the 1600x960 size is landscape; Update shows the ad only
-		/// while this mode is the active one.
+		/// Update shows the ad only while this mode is the active one.
 		/// </summary>
-		private readonly DrawMode portraitDraw = new DrawMode(1600,960);
+		private readonly DrawMode landscapeDraw = new DrawMode(1600,960);
 		private WombatAdView cornerAdView;
 		private bool needToResetAd;
 		
@@ -67,7 +66,7 @@ namespace Backgammon {
 		
 		public override void Initialize() {
 			base.Initialize();
-			InitializeDrawMode(portraitDraw,
+			InitializeDrawMode(landscapeDraw,
 				new[] {
 					new GameButton(new Vector2(800,380), "mainmenu/playbutton", null, game.GetResourceString("PlayButton"), "fonts/calibria"),
 					new GameButton(new Vector2(800,580), "mainmenu/resumebutton", null, game.GetResourceString("Resume"), "fonts/calibria"),
@@ -225,7 +224,7 @@ namespace Backgammon {
 			// is missing or a resize was flagged.
 			if (ActiveChild == null && !game.IsTransitioning) {
 				if ( (cornerAdView == null) || needToResetAd) {
-					if (DrawMode == portraitDraw) {
+					if (DrawMode == landscapeDraw) {
 						SetupAdvertising();
 					} else {
 						RemoveAdvertising();

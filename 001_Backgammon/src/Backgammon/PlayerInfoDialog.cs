@@ -72,7 +72,7 @@ namespace Backgammon {
 		}
 		#region Fields
 		
-		private DrawMode portraitDraw = new DrawMode(1600,960);
+		private DrawMode landscapeDraw = new DrawMode(1600,960);
 		
 		#endregion
 
@@ -83,7 +83,7 @@ namespace Backgammon {
 
 		public override void Initialize() {
 			base.Initialize();
-			InitializeDrawMode(portraitDraw,
+			InitializeDrawMode(landscapeDraw,
 				new[] {
 					new GameButton(new Vector2(800,890), "gamesetup/startbutton", null, game.GetResourceString("Ok"), "fonts/calibria"),
 					new GameButton(new Vector2(800,150), "avatars/namebutton"),

@@ -20,7 +20,7 @@ namespace Backgammon.GameModel
         /// Layout coordinates below are in this 1600x960 space; the dialog art is centered at (800,
         /// 480), its midpoint.
         /// </summary>
-        private DrawMode portraitDraw = new DrawMode(1600, 960);
+        private DrawMode landscapeDraw = new DrawMode(1600, 960);
         public ConfirmDoubleDialog(SaladGame game) : base(game)
         {
         }
@@ -30,7 +30,7 @@ namespace Backgammon.GameModel
             base.Initialize();
             // Array order matters: index 0 must stay the Yes button and index 1 the No button,
             // matching YES_BUTTON and NO_BUTTON.
-            InitializeDrawMode(portraitDraw, new GameButton[]
+            InitializeDrawMode(landscapeDraw, new GameButton[]
             {
                 new GameButton(new Vector2(650, 610),
                     "largebutton",

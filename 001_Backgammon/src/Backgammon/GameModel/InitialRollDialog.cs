@@ -32,7 +32,7 @@ namespace Backgammon.GameModel
 
         public GameModelUI GameModel { get { return (GameModelUI)game["gameModel"]; } }
 
-        DrawMode portraitDraw = new DrawMode(1600, 960);
+        DrawMode landscapeDraw = new DrawMode(1600, 960);
 
 
         public InitialRollDialog(SaladGame game)
@@ -48,7 +48,7 @@ namespace Backgammon.GameModel
             // Button order here sets the ids: the roll button is index 0 (ROLL_BUTTON) and the
             // close button index 1 (CLOSE_BUTTON), so reordering breaks ButtonSelected and
             // GetButtonState.
-            this.InitializeDrawMode(portraitDraw, new GameButton(new Vector2(800, 666), "gamemodel/initialrollbutton", null, game.GetResourceString("Roll"), "fonts/calibria"), new GameButton(new Vector2(1260, 180), "closebutton"));
+            this.InitializeDrawMode(landscapeDraw, new GameButton(new Vector2(800, 666), "gamemodel/initialrollbutton", null, game.GetResourceString("Roll"), "fonts/calibria"), new GameButton(new Vector2(1260, 180), "closebutton"));
             confirmDialog = new SkipTutorialConfirmDialog(game);
             RegisterChild(confirmDialog);
             RegisterDemandAssets("gamemodel/firstrolldialog", "gamemodel/initialrollbutton");

@@ -30,12 +30,12 @@ namespace Backgammon.GameModel
         /// Layout is authored in a 1600x960 virtual space, and every position below uses those
         /// units.
         /// </summary>
-        DrawMode portraitDraw = new DrawMode(1600, 960);
+        DrawMode landscapeDraw = new DrawMode(1600, 960);
 
         public override void Initialize()
         {
             base.Initialize();
-            InitializeDrawMode(portraitDraw, new GameButton[] {
+            InitializeDrawMode(landscapeDraw, new GameButton[] {
                 new GameButton(new Vector2(800, 660), "gamemodel/continuebutton", null, game.GetResourceString("Continue"), "fonts/calibria", null, false, "sounds/button")
             });
             RegisterDemandAssets(new string[] { "gamemodel/scoredialog", "gamemodel/continuebutton" });

@@ -26,12 +26,12 @@ namespace Backgammon.GameModel
         {
         }
 
-        DrawMode portraitDraw = new DrawMode(1600, 960);
+        DrawMode landscapeDraw = new DrawMode(1600, 960);
 
         public override void Initialize()
         {
             base.Initialize();
-            InitializeDrawMode(portraitDraw, new GameButton[] {
+            InitializeDrawMode(landscapeDraw, new GameButton[] {
                 new GameButton(new Vector2(580, 694), "gamesetup/startbutton", null, game.GetResourceString("Take"), "fonts/calibria", null, false, "sounds/button"),
                 new GameButton(new Vector2(1020, 694), "gamesetup/startbutton", null, game.GetResourceString("Drop"), "fonts/calibria", null, false, "sounds/button")
             });

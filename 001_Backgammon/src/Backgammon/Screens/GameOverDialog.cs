@@ -31,7 +31,7 @@ namespace Backgammon.Screens
 		
 		private const int NAME_SPACING = 130;
 		
-		private DrawMode portraitDraw = new DrawMode (1600, 960);
+		private DrawMode landscapeDraw = new DrawMode (1600, 960);
 		
 		public GameOverDialog (SaladGame game)
 			: base (game)
@@ -42,7 +42,7 @@ namespace Backgammon.Screens
 		{
 			base.Initialize ();
 			// Array order sets the index of each button: 0 play again, 1 main menu, 2 continue.
-			InitializeDrawMode (portraitDraw, new GameButton[] {
+			InitializeDrawMode (landscapeDraw, new GameButton[] {
 				new GameButton (new Vector2(1150, 895), "gamesetup/startbutton", null, game.GetResourceString ("PlayAgain"), "fonts/calibria", null, false, "sounds/button", 1f, 1), // play again
 				new GameButton (new Vector2(450, 895), "gamesetup/startbutton", null, game.GetResourceString ("MainMenu"), "fonts/calibria", null, false, "sounds/button", 1f, 1), // main menu
 				new GameButton (new Vector2(1150, 895), "gamesetup/startbutton", null, game.GetResourceString ("Continue"), "fonts/calibria", null, false, "sounds/button", 1f, 1), // continue button
