@@ -60,10 +60,10 @@ namespace Backgammon2
             }
         }
 
-        public NeuralNetwork(string p)
+        public NeuralNetwork(string path)
         {
             string json = "";
-            using (Stream titleStream = TitleContainer.OpenStream(p))
+            using (Stream titleStream = TitleContainer.OpenStream(path))
             {
                 using (var reader = new StreamReader(titleStream))
                 {
@@ -73,23 +73,23 @@ namespace Backgammon2
 
             // The JSON holds layer, then unit, then weights. The input count comes from the length
             // of the first unit's weight array.
-            double[][][] ass = JsonConvert.DeserializeObject<double[][][]>(json);
+            double[][][] weights = JsonConvert.DeserializeObject<double[][][]>(json);
 
-            this.input = new InputUnit[ass[0][0].Length];
+            this.input = new InputUnit[weights[0][0].Length];
             for (int i = 0; i < input.Length; i++)
                 this.input[i] = new InputUnit();
 
 
-            this.hidden = new HiddenUnit[ass.Length][];
+            this.hidden = new HiddenUnit[weights.Length][];
             for (int i = 0; i < hidden.Length; i++)
             {
-                this.hidden[i] = new HiddenUnit[ass[i].Length];
+                this.hidden[i] = new HiddenUnit[weights[i].Length];
                 for (int j = 0; j < hidden[i].Length; j++)
                 {
                     if (i == 0)
-                        this.hidden[i][j] = new HiddenUnit(this.input, ass[i][j]);
+                        this.hidden[i][j] = new HiddenUnit(this.input, weights[i][j]);
                     else
-                        this.hidden[i][j] = new HiddenUnit(this.hidden[i - 1], ass[i][j]);
+                        this.hidden[i][j] = new HiddenUnit(this.hidden[i - 1], weights[i][j]);
                 }
             }
         }

@@ -46,7 +46,7 @@ namespace Salad
         protected float maxScrollOffset;
         protected float scrollVel;
         protected float scrollMoved;
-        protected float scrollBarDrawIndex;
+        protected float scrollBarLength;
   
 	    #region initialization
 	    public ScrollSaladGameComponent(SaladGame game) : base(game)
@@ -175,11 +175,11 @@ namespace Salad
                 // Bar length is the visible fraction of the content, clamped to 0.2–1, times the
                 // track less 120. With a height of 400 and max 1200 the fraction is 0.25, giving
                 // 0.25*280 = 70. maxScrollOffset is a float, so this is not integer division.
-                scrollBarDrawIndex = MathHelper.Clamp(scrollerRect.Height / (maxScrollOffset + scrollerRect.Height), .2f, 1)  *(scrollerRect.Height  - 120);  
+                scrollBarLength = MathHelper.Clamp(scrollerRect.Height / (maxScrollOffset + scrollerRect.Height), .2f, 1)  *(scrollerRect.Height  - 120);  
              }
              else
              {
-                scrollBarDrawIndex = MathHelper.Clamp(scrollerRect.Width / (maxScrollOffset + scrollerRect.Width), .2f, 1)  *(scrollerRect.Width  - 120);
+                scrollBarLength = MathHelper.Clamp(scrollerRect.Width / (maxScrollOffset + scrollerRect.Width), .2f, 1)  *(scrollerRect.Width  - 120);
              }
 
         }
@@ -194,13 +194,13 @@ namespace Salad
             {
                 // Math.Max(1, ...) avoids division by zero when the content fits, which keeps the
                 // bar at the top.
-                game.Util.DrawRectangle(batch, new Rectangle(scrollerRect.X + scrollerRect.Width - 20, (int)((scrollerRect.Y  + SCROLL_BAR_WIDTH) + MathHelper.Clamp(scrollOffset, 0 , maxScrollOffset) / Math.Max(1, maxScrollOffset) * (scrollerRect.Height - scrollBarDrawIndex - 20) + 0.5f), SCROLL_BAR_WIDTH, 
-                    (int)(scrollBarDrawIndex + 0.5f)), color);   
+                game.Util.DrawRectangle(batch, new Rectangle(scrollerRect.X + scrollerRect.Width - 20, (int)((scrollerRect.Y  + SCROLL_BAR_WIDTH) + MathHelper.Clamp(scrollOffset, 0 , maxScrollOffset) / Math.Max(1, maxScrollOffset) * (scrollerRect.Height - scrollBarLength - 20) + 0.5f), SCROLL_BAR_WIDTH, 
+                    (int)(scrollBarLength + 0.5f)), color);   
             }
             else
             {
-                game.Util.DrawRectangle(batch, new Rectangle((int)((scrollerRect.X  + MIN_SCROLL_BAR_HEIGHT) + MathHelper.Clamp(scrollOffset, 0 , maxScrollOffset) / Math.Max(1, maxScrollOffset) * (scrollerRect.Width - scrollBarDrawIndex -120) + 0.5f), scrollerRect.Y + scrollerRect.Height - 20,
-                    (int)(scrollBarDrawIndex + 0.5f), SCROLL_BAR_WIDTH), color);
+                game.Util.DrawRectangle(batch, new Rectangle((int)((scrollerRect.X  + MIN_SCROLL_BAR_HEIGHT) + MathHelper.Clamp(scrollOffset, 0 , maxScrollOffset) / Math.Max(1, maxScrollOffset) * (scrollerRect.Width - scrollBarLength -120) + 0.5f), scrollerRect.Y + scrollerRect.Height - 20,
+                    (int)(scrollBarLength + 0.5f), SCROLL_BAR_WIDTH), color);
             }
                        
         }

@@ -199,11 +199,11 @@ namespace Backgammon.GameModel
                     // The dice sheet has 6 columns and 2 rows, so frames 0-11 cycle; e.g. counter
                     // 27 gives frame 3, column 3, row 0.
                     int frame = this.GameModel.diceFrameCounter % 12;
-                    int frame1 = frame % 6;
-                    int frame2 = frame / 6;
+                    int column = frame % 6;
+                    int row = frame / 6;
 
-                    batch.Draw(dice, INITIAL_DICE_POS_1, new Rectangle(frame1 * (dice.Width / 6), frame2 * (dice.Height / 2), dice.Width / 6, dice.Height / 2), Color.White);
-                    batch.Draw(dice, INITIAL_DICE_POS_2, new Rectangle(frame1 * (dice.Width / 6), frame2 * (dice.Height / 2), dice.Width / 6, dice.Height / 2), Color.White);
+                    batch.Draw(dice, INITIAL_DICE_POS_1, new Rectangle(column * (dice.Width / 6), row * (dice.Height / 2), dice.Width / 6, dice.Height / 2), Color.White);
+                    batch.Draw(dice, INITIAL_DICE_POS_2, new Rectangle(column * (dice.Width / 6), row * (dice.Height / 2), dice.Width / 6, dice.Height / 2), Color.White);
                     // While rolling, only the spinning frames are drawn and the settled dice below
                     // are skipped.
                     return;
@@ -222,42 +222,42 @@ namespace Backgammon.GameModel
                 Vector2 pos = INITIAL_DICE_POS_1;
                 if (i == 1)
                     pos = INITIAL_DICE_POS_2;
-                int frame1 = 0;
-                int frame2 = 0;
+                int column = 0;
+                int row = 0;
                 // Each face value 1-6 maps to a fixed column and row on the dice sheet; any other
                 // value falls through to the cell used for 6.
                 if (GameModel.animatedDices[i] == 1)
                 {
-                    frame1 = 3;
-                    frame2 = 0;
+                    column = 3;
+                    row = 0;
                 }
                 else if (GameModel.animatedDices[i] == 2)
                 {
-                    frame1 = 5;
-                    frame2 = 0;
+                    column = 5;
+                    row = 0;
                 }
                 else if (GameModel.animatedDices[i] == 3)
                 {
-                    frame1 = 1;
-                    frame2 = 0;
+                    column = 1;
+                    row = 0;
                 }
                 else if (GameModel.animatedDices[i] == 4)
                 {
-                    frame1 = 5;
-                    frame2 = 1;
+                    column = 5;
+                    row = 1;
                 }
                 else if (GameModel.animatedDices[i] == 5)
                 {
-                    frame1 = 1;
-                    frame2 = 1;
+                    column = 1;
+                    row = 1;
                 }
                 else
                 {
-                    frame1 = 3;
-                    frame2 = 1;
+                    column = 3;
+                    row = 1;
                 }
 
-                batch.Draw(dice, pos, new Rectangle(frame1 * (dice.Width / 6), frame2 * (dice.Height / 2), dice.Width / 6, dice.Height / 2), Color.White);
+                batch.Draw(dice, pos, new Rectangle(column * (dice.Width / 6), row * (dice.Height / 2), dice.Width / 6, dice.Height / 2), Color.White);
             }
         }
     }

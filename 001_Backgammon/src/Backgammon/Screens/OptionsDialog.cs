@@ -50,7 +50,7 @@ namespace Backgammon.Screens
 			base.Initialize ();
 			
 			// close button
-			List<GameButton> drawMode = new List<GameButton> () {
+			List<GameButton> allButtons = new List<GameButton> () {
 				new GameButton (new Vector2 (1360, 105), "closebutton", null, null, null, null, false, "sounds/button", 1f),
 			};
 			
@@ -80,11 +80,11 @@ namespace Backgammon.Screens
 			
 			// The order here sets the button indexes: close 0, themes 1-4, player one checkers
 			// 5-8, player two checkers 9-12.
-			drawMode.AddRange(buttons);
-			drawMode.AddRange(p1buttons);
-			drawMode.AddRange(p2buttons);
+			allButtons.AddRange(buttons);
+			allButtons.AddRange(p1buttons);
+			allButtons.AddRange(p2buttons);
 			
-			InitializeDrawMode (mainDraw, drawMode.ToArray ());
+			InitializeDrawMode (mainDraw, allButtons.ToArray ());
 			
 			RegisterDemandAssets (new string[] { 
 				 "options/optionsdialog",

@@ -148,30 +148,30 @@ namespace Backgammon.Screens
          
          // Game win rate shows "-" until at least one game is played, which avoids dividing by
          // zero.
-         var winRate1st = "-";
+         var gameWinRate = "-";
          
          if (AppSettingsManager.AppSettings.GamesPlayed > 0)
 			{
 				// Integer arithmetic truncates, e.g. 2 wins of 3 games gives 200/3 = 66%.
 				// Multiplying before dividing keeps the percentage, since 2/3*100 would give 0.
-				winRate1st = (AppSettingsManager.AppSettings.GamesWins * 100 / AppSettingsManager.AppSettings.GamesPlayed).ToString() + "%";
+				gameWinRate = (AppSettingsManager.AppSettings.GamesWins * 100 / AppSettingsManager.AppSettings.GamesPlayed).ToString() + "%";
 			}
          
-         var winRate2nd = "-";
+         var roundWinRate = "-";
          
          if (AppSettingsManager.AppSettings.RoundsPlayed > 0)
 			{
 				// Round win rate uses the same rule, e.g. 5 of 8 rounds gives 500/8 = 62%.
-				winRate2nd = (AppSettingsManager.AppSettings.RoundsWins*100/AppSettingsManager.AppSettings.RoundsPlayed).ToString() + "%";
+				roundWinRate = (AppSettingsManager.AppSettings.RoundsWins*100/AppSettingsManager.AppSettings.RoundsPlayed).ToString() + "%";
 			}
-         // Round values sit in the left column and game values in the middle one, so winRate2nd
-         // (rounds) goes in the left box and winRate1st (games) in the middle box.
+         // Round values sit in the left column and game values in the middle one, so roundWinRate
+         // goes in the left box and gameWinRate in the middle box.
          batch.DrawWrappedString(AssetHelper.GetBMFont("fonts/calibric"), new WrappedTextCall(AppSettingsManager.AppSettings.RoundsWins.ToString(), new Rectangle(320, 384, 109, 74), FontMode.Center, VerticalAlign.Center, BackgammonGame.TextColor, false),
 			    													      new WrappedTextCall(AppSettingsManager.AppSettings.RoundsPlayed.ToString(), new Rectangle(458, 383, 109, 74), FontMode.Center, VerticalAlign.Center, BackgammonGame.TextColor, false),
 			    													      new WrappedTextCall(AppSettingsManager.AppSettings.GamesWins.ToString(), new Rectangle(674, 384, 109, 74), FontMode.Center, VerticalAlign.Center, BackgammonGame.TextColor, false),
 			    													      new WrappedTextCall(AppSettingsManager.AppSettings.GamesPlayed.ToString(), new Rectangle(814, 383, 109, 74), FontMode.Center, VerticalAlign.Center, BackgammonGame.TextColor, false),
-			    													      new WrappedTextCall(winRate2nd, new Rectangle(319, 511, 249, 78), FontMode.Center, VerticalAlign.Center, BackgammonGame.TextColor, false),
-			    													      new WrappedTextCall(winRate1st, new Rectangle(675, 511, 249, 78), FontMode.Center, VerticalAlign.Center, BackgammonGame.TextColor, false),
+			    													      new WrappedTextCall(roundWinRate, new Rectangle(319, 511, 249, 78), FontMode.Center, VerticalAlign.Center, BackgammonGame.TextColor, false),
+			    													      new WrappedTextCall(gameWinRate, new Rectangle(675, 511, 249, 78), FontMode.Center, VerticalAlign.Center, BackgammonGame.TextColor, false),
 			    													      new WrappedTextCall(AppSettingsManager.AppSettings.Doubles.ToString(), new Rectangle(1235, 372, 65, 62), FontMode.Center, VerticalAlign.Center, BackgammonGame.TextColor, false),
 			    													      new WrappedTextCall(AppSettingsManager.AppSettings.Gammons.ToString(), new Rectangle(1235, 459, 65, 62), FontMode.Center, VerticalAlign.Center, BackgammonGame.TextColor, false),
 			    													      new WrappedTextCall(AppSettingsManager.AppSettings.Backgammons.ToString(), new Rectangle(1235, 548, 65, 62), FontMode.Center, VerticalAlign.Center, BackgammonGame.TextColor, false));		    													      
