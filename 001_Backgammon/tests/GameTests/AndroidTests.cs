@@ -10,11 +10,11 @@ using Xunit;
 namespace GameTests
 {
     /// <summary>
-    /// The game's Android-facing jobs through the stand-ins: the review prompt's store intent and a player's name typed
+    /// What the game asks of Android, through the stand-ins: the review prompt's store intent and a player's name typed
     /// through XNA's Guide (read from standard input here).
     /// </summary>
     [Collection("Game")]
-    public class AndroidJobsTests : GameTestBase
+    public class AndroidTests : GameTestBase
     {
         const int PLAY = 0, PLAYER_INFO_1 = 3, NAME = 1, AVATAR_2 = 3;
 

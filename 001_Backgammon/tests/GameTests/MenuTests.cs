@@ -13,11 +13,11 @@ using Xunit;
 namespace GameTests
 {
     /// <summary>
-    /// The jobs of the start, the main menu, the game setup and the settings, through the game's
+    /// The start, the main menu, the game setup and the settings, through the game's
     /// own classes as BackgammonGame joins them.
     /// </summary>
     [Collection("Game")]
-    public class GameJobTests : GameTestBase
+    public class MenuTests : GameTestBase
     {
         // Button indices, in the order each screen lays them out.
         const int PLAY = 0, SOUND = 2, SETTINGS = 3, STATS = 4, HELP = 5, REVIEW = 6;
