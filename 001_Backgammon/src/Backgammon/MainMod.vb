@@ -370,7 +370,7 @@ Module MainMod
                 MsgBox("Player " & PlayerSequence(CurrentPlayer).MyColor & " has " & CountBar & " Checker(s) on the Bar" & vbLf & _
                 "that must to be brought in the game first before any other move can be made." & vbLf & _
                 "The Dice values give no allowable move for a Bar Checker." & vbLf & _
-                "Player " & PlayerSequence(CurrentPlayer).MyColor & " therefore looses this turn.", 48 + 0, "Backgammon says:")
+                "Player " & PlayerSequence(CurrentPlayer).MyColor & " therefore looses this turn.", MsgBoxStyle.Exclamation, "Backgammon says:")
                 SwapPlayers()
                 Return
             End If
@@ -381,7 +381,7 @@ Module MainMod
             Dim MsgStr As String = "Player " & PlayerSequence(CurrentPlayer).MyColor & " has no possible moves" & _
             " and looses this turn."
             BackGammon.txt_info.Text = MsgStr
-            MsgBox(MsgStr, 48 + 0, "Backgammon says:")
+            MsgBox(MsgStr, MsgBoxStyle.Exclamation, "Backgammon says:")
 
             SwapPlayers()
             Return
@@ -416,7 +416,7 @@ Module MainMod
                         ' and the MinMax paths to use only the other die.
                         TurnStatus(inx).MoveHasbeenMade = True
                         Log(PlayerSequence(CurrentPlayer).MyColor & " has no valid move for die value " & curr.DieValue)
-                        MsgBox("No valid move for die value " & curr.DieValue & ", die is consequently crossed out.", 64 + 0, "Backgammon says:")
+                        MsgBox("No valid move for die value " & curr.DieValue & ", die is consequently crossed out.", MsgBoxStyle.Information, "Backgammon says:")
                     Else
                         Exit For
                     End If
@@ -2044,7 +2044,7 @@ Post_checklocatie:
                         '       Only set KijkZ to False if at least one die is allowed to be clicked again
                         KijkZ = False
                     Else
-                        MsgBox("Skipping next move, there are no allowable moves for Die value " & TurnStatus(ij).DieValue, 64 + 0, "Backgammon says")
+                        MsgBox("Skipping next move, there are no allowable moves for Die value " & TurnStatus(ij).DieValue, MsgBoxStyle.Information, "Backgammon says")
                         TurnStatus(ij).MoveHasbeenMade = True
                     End If
                 End If
@@ -2056,7 +2056,7 @@ Post_checklocatie:
                     If TurnStatus(ij).MoveCount >= 1 Then
                         If GetMoveCountPerDieValue(TurnStatus(ij).DieValue) = 0 Then
 
-                            MsgBox("Backgammon will rollback the previous move. You must play Die value " & TurnStatus(ij).DieValue & " first!", 48 + 0, "Backgammon says:")
+                            MsgBox("Backgammon will rollback the previous move. You must play Die value " & TurnStatus(ij).DieValue & " first!", MsgBoxStyle.Exclamation, "Backgammon says:")
 
                             doRollBackPreviousMove(ZetIndex, FromPbChecker, FromCheckerPoint)
 
@@ -2111,7 +2111,7 @@ Post_checklocatie:
                     MsgStr = MsgStr & "The Die value gives no allowable move for a Bar Checker." & vbLf
                     MsgStr = MsgStr & "Player " & PlayerSequence(CurrentPlayer).MyColor & " therefore looses this turn."
                     BackGammon.txt_info.Text = MsgStr
-                    MsgBox(MsgStr, 48 + 0, "Backgammon says:")
+                    MsgBox(MsgStr, MsgBoxStyle.Exclamation, "Backgammon says:")
 
                     TakeBackAllowed = False             'is only determined at start of move, when checker is selected
                     SetTakebackImage()
@@ -2453,7 +2453,7 @@ Post_checklocatie:
                 If Tellertje >= 1 Then
                     Dim MsgStr As String = "Computer Player Black has no valid moves and looses his turn."
                     BackGammon.txt_info.Text = MsgStr
-                    MsgBox(MsgStr, 48 + 0, "Backgammon says:")
+                    MsgBox(MsgStr, MsgBoxStyle.Exclamation, "Backgammon says:")
                     TakeBackAllowed = False             'is only determined at start of move, when checker is selected
                     SetTakebackImage()
                     SwapPlayers()
@@ -2568,7 +2568,7 @@ Post_checklocatie:
             If Aantal >= 1 Then
                 'Guard if a checker is clicked which is not on the bar but the player still has checkers on bar
                 If InStr(Pawns(pos_key).MyLocation, "pb_blotbox") = 0 And Pawns(pos_key).CanMove Then
-                    MsgBox("You have a moveable Checker on the bar, that must be played first.", 64 + 0, "Backgammon says:")
+                    MsgBox("You have a moveable Checker on the bar, that must be played first.", MsgBoxStyle.Information, "Backgammon says:")
                     Exit Sub
                 End If
             End If
@@ -2612,7 +2612,7 @@ Post_checklocatie:
                 msg = msg & "I can Move: " & Pawns(pos_key).CanMove.ToString & vbCrLf
             End If
             msg = msg & "Selected for Move :" & Pawns(pos_key).Selected4Move.ToString
-            MsgBox(msg, 64 + 0, "Backgammon says")
+            MsgBox(msg, MsgBoxStyle.Information, "Backgammon says")
         End If
 
 
