@@ -236,7 +236,7 @@ Partial Public Class BackGammon
                         'in other terms the recording reached the end of the game 
                         'unattended 
                         currGME_ID = Get_Aantal("select GME_ID from Savegames where ID= " & Recording_GME_ID)
-                        iRedLbl = CStr(Get_String("select txt_info from SaveGames where ID  =" & currGME_ID))
+                        iRedLbl = Get_String("select txt_info from SaveGames where ID  =" & currGME_ID)
                         If InStr(iRedLbl, "Red") <> 0 Then
                             iNxtPlayer = "Red"
                         Else

@@ -212,23 +212,18 @@ Partial Public Class BackGammon
     ''' e, so passing Nothing is enough.
     ''' </summary>
     Public Sub BlackDoesDie1()
-        Dim Sender As Object = Nothing
-        Dim E As EventArgs = Nothing
-        Call Die1_Click(Sender, E)
+        Call Die1_Click(Nothing, Nothing)
 
     End Sub
 
     Public Sub BlackDoesDie2()
-        Dim Sender As Object = Nothing
-        Dim E As EventArgs = Nothing
-        Call Die2_Click(Sender, E)
+        Call Die2_Click(Nothing, Nothing)
 
     End Sub
 
     Private Sub Die1_Click(sender As Object, e As EventArgs) Handles Die1.Click
         Dim SymPos As Integer = -1
         Dim EmptyPos As Integer = -1
-        Dim Msg As String
 
         ' While a recorded game is replaying, user clicks on the dice are refused unless
         ' OverRuleDiceBan is set.
@@ -271,8 +266,7 @@ Partial Public Class BackGammon
                 End If
             End If
         Else
-            Msg = "Left"
-            doDiceClick(Msg)
+            doDiceClick("Left")
         End If
 
     End Sub
@@ -280,7 +274,6 @@ Partial Public Class BackGammon
     Private Sub Die2_Click(sender As Object, e As EventArgs) Handles Die2.Click
         Dim SymPos As Integer = -1
         Dim EmptyPos As Integer = -1
-        Dim Msg As String
 
         ' Same rules as Die1_Click, but for the right die and its own allowance counter.
         If SessionIsRecording And OverRuleDiceBan = False Then
@@ -315,8 +308,7 @@ Partial Public Class BackGammon
                 End If
             End If
         Else
-            Msg = "Right"
-            doDiceClick(Msg)
+            doDiceClick("Right")
         End If
 
     End Sub

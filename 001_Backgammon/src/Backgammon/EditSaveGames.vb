@@ -76,8 +76,7 @@ Public Class EditSaveGames
         ' Description:
         'DEActivate Restore button if NOTHING is selected in lv list
         '******************************************************************************
-        Dim nn As Integer = lv.SelectedItems.Count ' Kontroleer of er rows in listview gemark is
-        If nn = 0 Then
+        If lv.SelectedItems.Count = 0 Then ' Kontroleer of er rows in listview gemark is
             btn_restore.Enabled = False
             Exit Sub
         Else
@@ -118,10 +117,7 @@ Public Class EditSaveGames
             Dim mySql As String = "PRAGMA foreign_keys = ON; delete from SaveGames where id =" & gameId.ToString()
             Meld("Removing Save Game " & vv)
 
-            Dim ff As Boolean
-            ff = RemoveSaveGame(mySql)
-
-            If ff = False Then  ' Could Not write to database 
+            If RemoveSaveGame(mySql) = False Then  ' Could Not write to database 
                 Meld("Could not remove Save Game " & vv)
             End If
 
@@ -135,9 +131,7 @@ Public Class EditSaveGames
                 Connect.Open()
             End If
 
-            Dim gg As String
-            gg = "PRAGMA foreign_keys = ON; delete from SaveGames where gme_id =" & gameId.ToString()
-            ExecuteSQL(gg)
+            ExecuteSQL("PRAGMA foreign_keys = ON; delete from SaveGames where gme_id =" & gameId.ToString())
 
             If Connect.State = ConnectionState.Open Then
                 Connect.Close()

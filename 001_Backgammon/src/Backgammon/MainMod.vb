@@ -1408,8 +1408,7 @@ Module MainMod
                 Exit Sub
             End If
             ' ValidateMove checks the pawn the caller marked with Selected4Move.
-            Dim OK As Boolean = ValidateMove(BackGammon.Die2.Tag, PointIndex, DestinationIndex)
-            If OK = False Then
+            If ValidateMove(BackGammon.Die2.Tag, PointIndex, DestinationIndex) = False Then
                 'The die can not be used for this pawn
                 MinMax(MinMaxInx).Level1BPointInx = -1
                 MinMax(MinMaxInx).Level1BValue = -1000
@@ -1543,8 +1542,7 @@ Module MainMod
                 MinMax(MinMaxInx).Level2AValue = -1000
                 Exit Sub
             End If
-            Dim OK As Boolean = ValidateMove(BackGammon.Die1.Tag, PointIndex, DestinationIndex)
-            If OK = False Then
+            If ValidateMove(BackGammon.Die1.Tag, PointIndex, DestinationIndex) = False Then
                 'The die can not be used for this pawn
                 MinMax(MinMaxInx).Level1APointInx = -1
                 MinMax(MinMaxInx).Level1AValue = -1000
@@ -2104,8 +2102,7 @@ Post_checklocatie:
                 Dim Toegang As Integer = 0
                 ' With checkers still on the bar and no entry for the remaining die, the turn is
                 ' lost.
-                Dim Ok4Bar As Boolean = IsBarOK(Toegang)
-                If Not Ok4Bar Then
+                If Not IsBarOK(Toegang) Then
                     Dim MsgStr As String = "Player " & PlayerSequence(CurrentPlayer).MyColor & " has " & Toegang & " Checker(s) on the Bar" & vbLf
                     MsgStr = MsgStr & "that must to be brought in the game first before any other move can be made." & vbLf
                     MsgStr = MsgStr & "The Die value gives no allowable move for a Bar Checker." & vbLf
@@ -3117,8 +3114,6 @@ Post_checklocatie:
             cmd.Dispose()
         Catch ex As Exception
             MsgBox("[VulEdit_lv] error: " & ex.Message)
-        Finally
-            Dim cont As Integer = EditSaveGames.lv.Items.Count
         End Try
     End Sub
     Public Function CompactString(ByVal MyString As String, _
