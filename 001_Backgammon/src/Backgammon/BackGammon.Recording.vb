@@ -226,18 +226,18 @@ Partial Public Class BackGammon
                     'be called and only if the active player really will change it is 
                     'allowed to swap
 
-                    Dim iPlayer As String = RecordedMoves(LastMoveIx).Player, iNxtPlayer As String = "", iRedLbl As String = "", currGME_ID As Integer = 0
+                    Dim iPlayer As String = RecordedMoves(LastMoveIx).Player, iNxtPlayer As String = "", iNxtInfo As String = "", currGME_ID As Integer = 0
                     If LastMoveIx < RecordedMoves.Length - 1 Then
                         iNxtPlayer = RecordedMoves(LastMoveIx + 1).Player
-                        iRedLbl = RecordedMoves(LastMoveIx + 1).Txt_info
+                        iNxtInfo = RecordedMoves(LastMoveIx + 1).Txt_info
                     Else
                         'User is viewing last move processed (of the total game !) 
                         'the recording was aaerted at the last moment of the game
                         'in other terms the recording reached the end of the game 
                         'unattended 
                         currGME_ID = Get_Aantal("select GME_ID from Savegames where ID= " & Recording_GME_ID)
-                        iRedLbl = Get_String("select txt_info from SaveGames where ID  =" & currGME_ID)
-                        If InStr(iRedLbl, "Red") <> 0 Then
+                        iNxtInfo = Get_String("select txt_info from SaveGames where ID  =" & currGME_ID)
+                        If InStr(iNxtInfo, "Red") <> 0 Then
                             iNxtPlayer = "Red"
                         Else
                             iNxtPlayer = "Black"
@@ -259,7 +259,7 @@ Partial Public Class BackGammon
                         SwapPlayers()
                         Exit Sub
                     Else ' no player swap
-                        txt_info.Text = iRedLbl
+                        txt_info.Text = iNxtInfo
                         ' With a double, the count allowed is one more than the count recorded at
                         ' this move.
                         If RecordedMoves(LastMoveIx).Die1 = RecordedMoves(LastMoveIx).Die2 Then

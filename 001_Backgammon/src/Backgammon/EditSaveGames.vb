@@ -105,20 +105,20 @@ Public Class EditSaveGames
         Cursor = Cursors.AppStarting
         ' The list is refilled only after this loop, because refilling it inside the loop would
         ' change SelectedItems while it is being walked.
-        For Each www As ListViewItem In lv.SelectedItems
-            Dim vv = www.SubItems(0).Text
+        For Each lvItem As ListViewItem In lv.SelectedItems
+            Dim idText = lvItem.SubItems(0).Text
             Dim gameId As Long
             ' The id is joined straight into the SQL text, so only a value that parses as a Long
             ' gets that far; any other value is reported and skipped.
-            If Not Long.TryParse(vv, gameId) Then
-                Meld("Could not remove Save Game " & vv)
+            If Not Long.TryParse(idText, gameId) Then
+                Meld("Could not remove Save Game " & idText)
                 Continue For
             End If
             Dim mySql As String = "PRAGMA foreign_keys = ON; delete from SaveGames where id =" & gameId.ToString()
-            Meld("Removing Save Game " & vv)
+            Meld("Removing Save Game " & idText)
 
             If RemoveSaveGame(mySql) = False Then  ' Could Not write to database 
-                Meld("Could not remove Save Game " & vv)
+                Meld("Could not remove Save Game " & idText)
             End If
 
             ' The second delete runs even when the first one failed.

@@ -1625,8 +1625,8 @@ Module MainMod
         Dim LevelValue As Integer = 0
         Dim Min1 As Integer = PointInx - 1
         Dim Plus1 As Integer = PointInx + 1
-        Dim RedPawnsBackmost As Integer = 0
-        Dim BlackPawnsForemost As Integer = 23
+        Dim BlackPawnsBackmost As Integer = 0
+        Dim RedPawnsBackmost As Integer = 23
         Try
             'Bypass all nice factors ASAP
             If PointInx < 0 Or Math.Abs(PointInx) > 23 Then
@@ -1650,13 +1650,13 @@ Module MainMod
 
             '       Search the lowest point with a Red Pawn
             For i As Integer = 29 To 0 Step -1
-                ' BlackPawnsForemost ends up as the lowest point index held by any Red pawn,
+                ' RedPawnsBackmost ends up as the lowest point index held by any Red pawn,
                 ' starting from 23.
                 If Pawns(i).Player = "Red" Then
-                    If Pawns(i).MyPointIndex < BlackPawnsForemost Then BlackPawnsForemost = Pawns(i).MyPointIndex
+                    If Pawns(i).MyPointIndex < RedPawnsBackmost Then RedPawnsBackmost = Pawns(i).MyPointIndex
                 End If
             Next
-            'BlackPawnsForemost = Punt met laagst gelegen RodeSteen
+            'RedPawnsBackmost = Punt met laagst gelegen RodeSteen
 
             '       First mainlevel: does this move hit a blot or must it be secured against a blot ?
 
@@ -1707,18 +1707,18 @@ Module MainMod
 
             '       Second Main level: search the backmost moveable black checker
             For i As Integer = 29 To 0 Step -1
-                ' RedPawnsBackmost ends up as the highest point index of a movable Black pawn,
+                ' BlackPawnsBackmost ends up as the highest point index of a movable Black pawn,
                 ' starting from 0.
                 If Pawns(i).Player = "Black" And Pawns(i).CanMove Then
 
-                    If Pawns(i).MyPointIndex > RedPawnsBackmost Then RedPawnsBackmost = Pawns(i).MyPointIndex
-                    'RedPawnsBackmost = Punt met het achterste Blackstuk dat kan worden verplaatst
+                    If Pawns(i).MyPointIndex > BlackPawnsBackmost Then BlackPawnsBackmost = Pawns(i).MyPointIndex
+                    'BlackPawnsBackmost = Punt met het achterste Blackstuk dat kan worden verplaatst
                 End If
             Next
 
             ' Adds 50 when the backmost movable Black pawn itself moves and still stands outside
             ' points 0..5.
-            If Math.Abs(CurrentInx) <> 42 AndAlso RedPawnsBackmost = CurrentInx And RedPawnsBackmost > 5 Then
+            If Math.Abs(CurrentInx) <> 42 AndAlso BlackPawnsBackmost = CurrentInx And BlackPawnsBackmost > 5 Then
                 LevelValue = LevelValue + 50
             End If
 
@@ -1726,17 +1726,17 @@ Module MainMod
             If Points(PointInx).Player = "None" And CInt(BackGammon.lbl_blotbox_red.Text) = 0 Then
                 ' Adds 22 only for a move to an empty point while Red has nothing on the bar and
                 ' every Red pawn lies above the backmost movable Black pawn.
-                If BlackPawnsForemost > RedPawnsBackmost Then
+                If RedPawnsBackmost > BlackPawnsBackmost Then
                     LevelValue = LevelValue + 22
                 End If
             End If
 
             ' ----- level 100 ----
-            Dim RedPawnsBehind As Boolean = True
+            Dim OthersAreHome As Boolean = True
             For i As Integer = 29 To 0 Step -1
-                If Pawns(i).Player = "Black" And Pawns(i).MyPointIndex <> RedPawnsBackmost Then
+                If Pawns(i).Player = "Black" And Pawns(i).MyPointIndex <> BlackPawnsBackmost Then
                     If Pawns(i).MyPointIndex > 5 Then
-                        RedPawnsBehind = False
+                        OthersAreHome = False
                         Exit For
                     End If
                 End If
@@ -1745,12 +1745,12 @@ Module MainMod
             '       If all other pawns are home and the backmost pawn moves
             '       then level 100 is reached
 
-            If RedPawnsBehind And RedPawnsBackmost = CurrentInx And RedPawnsBackmost > 5 Then
+            If OthersAreHome And BlackPawnsBackmost = CurrentInx And BlackPawnsBackmost > 5 Then
                 LevelValue = LevelValue + 100
             End If
 
             'BearOff backmost pawn
-            If PlayerCanBearOff("Black") And PointInx >= 0 And CurrentInx = RedPawnsBackmost Then
+            If PlayerCanBearOff("Black") And PointInx >= 0 And CurrentInx = BlackPawnsBackmost Then
                 ' Bearing off with the backmost checker replaces everything gathered so far with
                 ' 80. Only the 15 below can still be added.
                 LevelValue = 80
@@ -1887,13 +1887,13 @@ Module MainMod
         ' GetNextFreePointMember must run before any count changes. It reads
         ' Points(Destination).Value to pick the next free member name, or returns the opponent's
         ' "_01" member when a blot is to be hit.
-        Dim PictureOfFromCheckerPoint As PictureBox = GetNextFreePointMember(Destination, RemBlot)
+        Dim ToCheckerPoint As PictureBox = GetNextFreePointMember(Destination, RemBlot)
         Dim FromPbChecker As PictureBox = FromCheckerPoint.Controls(Pawns(ZetIndex).Name)
 
         ' The blot is removed before the drop, which empties the destination point. The increment
         ' further down then leaves exactly one checker there, owned by the mover.
         If RemBlot Then
-            doRemoveBlot(PictureOfFromCheckerPoint)
+            doRemoveBlot(ToCheckerPoint)
         End If
 
         'This loop may find undone moves with one, two three or four of the same dice values
@@ -1903,7 +1903,7 @@ Module MainMod
             ' doRollBackPreviousMove can reopen the same one.
             If Ogen = TurnStatus(RS).DieValue And Not TurnStatus(RS).MoveHasbeenMade Then
                 TurnStatus(RS).OldPosition = PrevLocation
-                TurnStatus(RS).NewPosition = PictureOfFromCheckerPoint.Name
+                TurnStatus(RS).NewPosition = ToCheckerPoint.Name
                 TurnStatus(RS).CheckerID = ZetIndex 'Pawns index number
                 OldTurnStatusIndex = RS
                 Index2Rollback2 = RS       'used by doRollBackPreviousMove
@@ -1962,14 +1962,14 @@ Module MainMod
         End Select
         '       actual move for checkers
         FromPbChecker.Visible = False
-        FromPbChecker.Parent = PictureOfFromCheckerPoint   'Does the drop
+        FromPbChecker.Parent = ToCheckerPoint   'Does the drop
         FromPbChecker.Location = New Point(0, 0)
         FromPbChecker.Visible = True
         FromPbChecker.BringToFront()
 
         '       Change the positional indicators of the checker moved
         Pawns(ZetIndex).MyPointIndex = Destination
-        Pawns(ZetIndex).MyLocation = PictureOfFromCheckerPoint.Name
+        Pawns(ZetIndex).MyLocation = ToCheckerPoint.Name
         Points(Destination).Value = Points(Destination).Value + 1
         Points(Destination).Player = PlayerSequence(CurrentPlayer).MyColor
 
@@ -2292,14 +2292,14 @@ Post_checklocatie:
                 Waarde = CInt(BackGammon.lbl_blackbox_count.Text) + 1
                 BackGammon.lbl_blackbox_count.Text = Right("0" & Waarde.ToString, 2)
         End Select
-        Dim ToCheckerPoint As PictureBox = FromCheckerPoint.Controls(Pawns(ZetIndex).Name)
+        Dim Checker As PictureBox = FromCheckerPoint.Controls(Pawns(ZetIndex).Name)
 
-        ToCheckerPoint.Visible = False
+        Checker.Visible = False
         'Bearing of indicates removal from board
-        ToCheckerPoint.Parent = HomeBox
-        ToCheckerPoint.Location = New Point(21, 7)
-        ToCheckerPoint.BringToFront()
-        ToCheckerPoint.Visible = True
+        Checker.Parent = HomeBox
+        Checker.Location = New Point(21, 7)
+        Checker.BringToFront()
+        Checker.Visible = True
         '       Change the positional indicators of the checker moved
         Pawns(ZetIndex).MyLocation = HomeBox.Name
         ' MyPointIndex 42 marks a borne-off checker. The board scans skip it, and it can no longer
@@ -2916,7 +2916,7 @@ Post_checklocatie:
         ' ---------------------------------------------------------------------
         Dim jah As Boolean = False
         Dim FromCheckerPoint As PictureBox = Nothing
-        Dim ToCheckerPoint As PictureBox = Nothing
+        Dim Checker As PictureBox = Nothing
         Try
             'first reset all counters of box contents
             BackGammon.lbl_blotbox_red.Text = "00"
@@ -2937,23 +2937,23 @@ Post_checklocatie:
                                 ' so they must be parked there before this runs. The Case Else
                                 ' below assumes the same.
                                 FromCheckerPoint = BackGammon.pb_redbox
-                                ToCheckerPoint = FromCheckerPoint.Controls(zetsteen.Name)
-                                ToCheckerPoint.Visible = False
-                                ToCheckerPoint.Parent = BackGammon.pb_blotbox_red
-                                ToCheckerPoint.Location = New Point(0, 0)
-                                ToCheckerPoint.BringToFront()
-                                ToCheckerPoint.Visible = True
+                                Checker = FromCheckerPoint.Controls(zetsteen.Name)
+                                Checker.Visible = False
+                                Checker.Parent = BackGammon.pb_blotbox_red
+                                Checker.Location = New Point(0, 0)
+                                Checker.BringToFront()
+                                Checker.Visible = True
                                 AantalKeer = CInt(BackGammon.lbl_blotbox_red.Text) + 1
                                 BackGammon.lbl_blotbox_red.Text = Right("0" & AantalKeer.ToString, 2)
                                 BackGammon.lbl_blotbox_red.Visible = True
                             Case "Black"
                                 FromCheckerPoint = BackGammon.pb_blackbox
-                                ToCheckerPoint = FromCheckerPoint.Controls(zetsteen.Name)
-                                ToCheckerPoint.Visible = False
-                                ToCheckerPoint.Parent = BackGammon.pb_blotbox_black
-                                ToCheckerPoint.Location = New Point(0, 0)
-                                ToCheckerPoint.BringToFront()
-                                ToCheckerPoint.Visible = True
+                                Checker = FromCheckerPoint.Controls(zetsteen.Name)
+                                Checker.Visible = False
+                                Checker.Parent = BackGammon.pb_blotbox_black
+                                Checker.Location = New Point(0, 0)
+                                Checker.BringToFront()
+                                Checker.Visible = True
 
                                 AantalKeer = CInt(BackGammon.lbl_blotbox_black.Text) + 1
                                 BackGammon.lbl_blotbox_black.Text = Right("0" & AantalKeer.ToString, 2)
@@ -2964,23 +2964,23 @@ Post_checklocatie:
                         Select Case zetsteen.Player
                             Case "Red"
                                 FromCheckerPoint = BackGammon.pb_redbox
-                                ToCheckerPoint = FromCheckerPoint.Controls(zetsteen.Name)
-                                ToCheckerPoint.Visible = False
-                                ToCheckerPoint.Parent = BackGammon.pb_redbox
-                                ToCheckerPoint.Location = New Point(21, 7)
-                                ToCheckerPoint.BringToFront()
-                                ToCheckerPoint.Visible = True
+                                Checker = FromCheckerPoint.Controls(zetsteen.Name)
+                                Checker.Visible = False
+                                Checker.Parent = BackGammon.pb_redbox
+                                Checker.Location = New Point(21, 7)
+                                Checker.BringToFront()
+                                Checker.Visible = True
                                 AantalKeer = CInt(BackGammon.lbl_redbox_count.Text) + 1
                                 BackGammon.lbl_redbox_count.Text = Right("0" & AantalKeer.ToString, 2)
                                 BackGammon.lbl_redbox_count.Visible = True
                             Case "Black"
                                 FromCheckerPoint = BackGammon.pb_blackbox
-                                ToCheckerPoint = FromCheckerPoint.Controls(zetsteen.Name)
-                                ToCheckerPoint.Visible = False
-                                ToCheckerPoint.Parent = BackGammon.pb_blackbox
-                                ToCheckerPoint.Location = New Point(21, 7)
-                                ToCheckerPoint.BringToFront()
-                                ToCheckerPoint.Visible = True
+                                Checker = FromCheckerPoint.Controls(zetsteen.Name)
+                                Checker.Visible = False
+                                Checker.Parent = BackGammon.pb_blackbox
+                                Checker.Location = New Point(21, 7)
+                                Checker.BringToFront()
+                                Checker.Visible = True
                                 AantalKeer = CInt(BackGammon.lbl_blackbox_count.Text) + 1
                                 BackGammon.lbl_blackbox_count.Text = Right("0" & AantalKeer.ToString, 2)
                                 BackGammon.lbl_blackbox_count.Visible = True
@@ -2989,15 +2989,15 @@ Post_checklocatie:
                         FromCheckerPoint = BackGammon.Controls(zetsteen.MyLocation)
                         'checkers are placed in the home boxes in the initial scenario
                         If zetsteen.Player = "Red" Then
-                            ToCheckerPoint = BackGammon.pb_redbox.Controls(zetsteen.Name)
+                            Checker = BackGammon.pb_redbox.Controls(zetsteen.Name)
                         Else
-                            ToCheckerPoint = BackGammon.pb_blackbox.Controls(zetsteen.Name)
+                            Checker = BackGammon.pb_blackbox.Controls(zetsteen.Name)
                         End If
-                        ToCheckerPoint.Visible = False
-                        ToCheckerPoint.Parent = FromCheckerPoint
-                        ToCheckerPoint.Location = New Point(0, 0)
-                        ToCheckerPoint.BringToFront()
-                        ToCheckerPoint.Visible = True
+                        Checker.Visible = False
+                        Checker.Parent = FromCheckerPoint
+                        Checker.Location = New Point(0, 0)
+                        Checker.BringToFront()
+                        Checker.Visible = True
                 End Select
 
             Next

@@ -348,13 +348,13 @@ Module SQL
     ''' </summary>
     Public Sub RecordMove(ByVal PawnInx As Integer, ByVal Ogen As Integer, ByVal Source As String, ByVal Destination As Integer)
 
-        Dim DoubleDie1 As Boolean = False
-        Dim DoubleDie2 As Boolean = False
+        Dim Die1HasCross As Boolean = False
+        Dim Die2HasCross As Boolean = False
 
         ' The die carrying the red cross picture is the marked die. It is recognised by comparing
         ' the parent's name with the die controls' names.
-        If BackGammon.pb_red_cross.Parent.Name = BackGammon.Die1.Name Then DoubleDie1 = True
-        If BackGammon.pb_red_cross.Parent.Name = BackGammon.Die2.Name Then DoubleDie2 = True
+        If BackGammon.pb_red_cross.Parent.Name = BackGammon.Die1.Name Then Die1HasCross = True
+        If BackGammon.pb_red_cross.Parent.Name = BackGammon.Die2.Name Then Die2HasCross = True
 
         ' Number sets replay order (LoadRecordedMoves sorts by it). It advances before the insert,
         ' so a failed insert still uses up a number.
@@ -371,8 +371,8 @@ Module SQL
                     & MoveNumber & "," _
                       & CInt(BackGammon.Die1.Tag) & "," _
                       & CInt(BackGammon.Die2.Tag) & "," _
-                      & DoubleDie1 & "," _
-                      & DoubleDie2 & "," _
+                      & Die1HasCross & "," _
+                      & Die2HasCross & "," _
                       & AllowedDoubleCount & "," _
                       & AllowedDie1Count & "," _
                       & AllowedDie2Count & "," _
