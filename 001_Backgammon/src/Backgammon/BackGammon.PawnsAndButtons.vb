@@ -515,8 +515,8 @@ Partial Public Class BackGammon
                 SetRecordingButtons()
             End If
         Else
-            ' This is the only place shown that sets GameInSession, so it happens on the first new
-            ' game only. Later new games go through the confirmation branch.
+            ' With no game in session the board is reset without asking, and GameInSession is set.
+            ' A new game while one is in session goes through the confirmation branch above.
             GameInSession = True
             GameStage = "Initial"
             CurrentPlayer = 0
