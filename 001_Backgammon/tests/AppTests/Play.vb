@@ -117,7 +117,8 @@ Module Play
         Return String.Join(",", Pawns.Select(Function(p) p.MyPointIndex))
     End Function
 
-    ''' <summary>A recording of Red's first two moves, ended as closing the window ends it.</summary>
+    ''' <summary>A recording of Red's first two moves, ended as closing the window ends it; a
+    ''' computer opponent's roll that follows is let run, as it does while a user goes on.</summary>
     Function MakeRecording(Optional opponent As String = "Human Opponent") As Integer
         StartRunning(opponent)
         Ui.Answers.Enqueue("two moves")
@@ -126,6 +127,8 @@ Module Play
         MoveWith(Board.Die1)
         MoveWith(Board.Die2)
         SaveEndGame()
-        Return RecordingID
+        Dim id = RecordingID
+        Assert.True(Ui.WaitFor(Function() Not Board.Timer.Enabled))
+        Return id
     End Function
 End Module
